@@ -3,7 +3,7 @@ Imports POSMySQL.POSControl
 Imports POSOPOSPrintUtil
 
 Friend Class DisplayOrderSQL
-    Private DBUtil As POSControl.CDBUtil
+    Private DBUtil As CDBUtil
 
     Public Sub New(ByVal newDBUtil As CDBUtil)
         DBUtil = newDBUtil
