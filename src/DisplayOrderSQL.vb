@@ -380,9 +380,9 @@ Friend Class DisplayOrderSQL
                     For intLinkMenuCount = 0 To arrSelectedLinkMenu.Length - 1
                         decAmount = CDec(arrSelectedLinkMenu(intLinkMenuCount)("Amount") / dtOrderDetail.Rows(intCount)("Amount"))
                         dtOrderDetail.Rows(intCount)("Price") = dtOrderDetail.Rows(intCount)("Price") + _
-                                            (arrSelectedLinkMenu(0)("Price") * decAmount)
+                                            (arrSelectedLinkMenu(intLinkMenuCount)("Price") * decAmount)
                         dtOrderDetail.Rows(intCount)("RetailPrice") = dtOrderDetail.Rows(intCount)("RetailPrice") + _
-                                            (arrSelectedLinkMenu(0)("RetailPrice") * decAmount)
+                                            (arrSelectedLinkMenu(intLinkMenuCount)("RetailPrice") * decAmount)
 
                         strSQL = "Update SummaryOrder" & posComID & _
                                 " Set Price = 0, " & _

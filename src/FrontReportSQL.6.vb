@@ -172,7 +172,7 @@ Partial Friend Class FrontReportSQL
             Case SummaryStockReport_Data.GroupSummaryStockBy.MaterialGroup
                 groupStockField = " m.MaterialGroupID, m.MaterialGroupCode, m.MaterialGroupName,  Sum(sr.MaterialAmount) as MaterialAmount, Min(m.MaterialOrdering) as MaterialOrdering "
                 groupStockBy2 = "Group By m.MaterialGroupID, m.MaterialGroupCode, m.MaterialGroupName "
-            Case SummaryStockReport_Data.GroupSummaryStockBy.MaterialDeptGroup
+            Case SummaryStockReport_Data.GroupSummaryStockBy.MaterialDept
                 groupStockField = " m.MaterialGroupID, m.MaterialGroupCode, m.MaterialGroupName, m.MaterialDeptID, m.MaterialDeptCode, m.MaterialDeptName,  Sum(sr.MaterialAmount) as MaterialAmount, Min(m.MaterialOrdering) as MaterialOrdering "
                 groupStockBy2 = "Group By m.MaterialGroupID, m.MaterialGroupCode, m.MaterialGroupName, m.MaterialDeptID, m.MaterialDeptCode, m.MaterialDeptName "
             Case Else
@@ -202,7 +202,7 @@ Partial Friend Class FrontReportSQL
             Case SummaryStockReport_Data.GroupSummaryStockBy.MaterialGroup
                 groupStockField = ", m.MaterialGroupID, m.MaterialGroupCode, m.MaterialGroupName "
                 groupStockBy2 = ", m.MaterialGroupID, m.MaterialGroupCode, m.MaterialGroupName "
-            Case SummaryStockReport_Data.GroupSummaryStockBy.MaterialDeptGroup
+            Case SummaryStockReport_Data.GroupSummaryStockBy.MaterialDept
                 groupStockField = ", m.MaterialGroupID, m.MaterialGroupCode, m.MaterialGroupName, m.MaterialDeptID, m.MaterialDeptCode, m.MaterialDeptName "
                 groupStockBy2 = ", m.MaterialGroupID, m.MaterialGroupCode, m.MaterialGroupName, m.MaterialDeptID, m.MaterialDeptCode, m.MaterialDeptName "
             Case Else

@@ -195,7 +195,7 @@ Module ListPaymentNoteModule
                 Case ListPaymentNoteReport_Data.PaymentNoteLineType.LineType_BlankLine
                     clsVariable.clsPrintReport._printReportList.Add(POSTypeClass.PrintReceiptOrder_Data.NewReceiptData(6, 5, "", "", "")) ' Blank Line
 
-                Case ListPaymentNoteReport_Data.PaymentNoteLineType.LineType_SeparateLine
+                Case ListPaymentNoteReport_Data.PaymentNoteLineType.LineType_Line
                     clsVariable.clsPrintReport._printReportList.Add(POSTypeClass.PrintReceiptOrder_Data.NewReceiptData(8, 5, "", "", ""))
 
                 Case ListPaymentNoteReport_Data.PaymentNoteLineType.LineType_NewPayment

@@ -246,7 +246,7 @@ Public Class POSDisplayFrontReport
         If isForNormalAndStockOnly = True Then
             viewReportType = SaleByProductModule.SaleByProductViewReport.SaleAndStockOnly
         Else
-            If isForStockOnly = False Then
+            If isForStockOnly = True Then
                 viewReportType = SaleByProductModule.SaleByProductViewReport.StockOnly
             Else
                 viewReportType = SaleByProductModule.SaleByProductViewReport.NormalSale

@@ -77,6 +77,10 @@ Public Class SaleByProductReport_Data
         LineType_AllStockOnlyPayTypeSummary
         LineType_BlankLine
         LineType_Line
+        LineType_DoubleLine
+        LineType_Title
+        LineType_Header
+        LineType_SubTotal
     End Enum
 End Class
 ''' <summary>
@@ -92,6 +96,8 @@ Class TimeRangeSaleReport_Data
         LineType_AveragePerCustomer
         LineType_BlankLine
         LineType_Line
+        LineType_DoubleLine
+        LineType_TotalLine
     End Enum
 End Class
 ''' <summary>
@@ -141,5 +147,6 @@ Class ProductFromDepositTransaction_Data
         LineType_NewDept
         LineType_BlankLine
         LineType_Line
+        LineType_Header
     End Enum
 End Class

@@ -697,7 +697,7 @@ Module ProductFromDepositReportModule
                 Select Case saleProduct.LineType
                     Case ProductFromDepositTransaction_Data.ProductDepositLineType.LineType_BlankLine
                         dtPrintData.Add(POSTypeClass.PrintReceiptOrder_Data.NewReceiptData(6, 5, "", "", ""))
-                    Case ProductFromDepositTransaction_Data.ProductDepositLineType.LineType_HorizonLine
+                    Case ProductFromDepositTransaction_Data.ProductDepositLineType.LineType_Line
                         dtPrintData.Add(POSTypeClass.PrintReceiptOrder_Data.NewReceiptData(8, 5, "", "", ""))
                     Case ProductFromDepositTransaction_Data.ProductDepositLineType.LineType_NewDate
                         dtPrintData.Add(POSTypeClass.PrintReceiptOrder_Data.NewReceiptData(1, 5, saleProduct.LeftColumn, "", "", True))
@@ -745,7 +745,7 @@ Module ProductFromDepositReportModule
 
                     Case ProductFromDepositTransaction_Data.ProductDepositLineType.LineType_BlankLine
                         dtPrintData.Add(POSTypeClass.PrintReceiptOrder_Data.NewReceiptData(6, 5, "", "", ""))
-                    Case ProductFromDepositTransaction_Data.ProductDepositLineType.LineType_HorizonLine
+                    Case ProductFromDepositTransaction_Data.ProductDepositLineType.LineType_Line
                         dtPrintData.Add(POSTypeClass.PrintReceiptOrder_Data.NewReceiptData(8, 5, "", "", ""))
                     Case ProductFromDepositTransaction_Data.ProductDepositLineType.LineType_NewDate
                         dtPrintData.Add(POSTypeClass.PrintReceiptOrder_Data.NewReceiptData(1, 5, saleProduct.LeftColumn, "", "", True))

@@ -163,7 +163,7 @@ Module SaleXZReportModule
             If IsDBNull(firstBill.Rows(0).Item("ReceiptYear")) Then firstBill.Rows(0).Item("ReceiptYear") = 0
             If IsDBNull(firstBill.Rows(0).Item("ReceiptMonth")) Then firstBill.Rows(0).Item("ReceiptMonth") = 0
             If IsDBNull(firstBill.Rows(0).Item("ReceiptID")) Then firstBill.Rows(0).Item("ReceiptID") = 0
-            rightColumnText = pRoMiSeUtil.pRoMiSeUtil.GetReceiptHeader(CStr(firstBill.Rows(0).Item("DocumentTypeHeader")), CInt(firstBill.Rows(0).Item("ReceiptYear")), _
+            rightColumnText = pRoMiSeUtil.pRoMiSeUtil.GetReceiptHeader(CStr(firstBill.Rows(0).Item("DocumentTypeHeader")), FrontUtil.clsUtilData.POSResetReceiptType, CInt(firstBill.Rows(0).Item("ReceiptYear")), _
                                                     CInt(firstBill.Rows(0).Item("ReceiptMonth")), CStr(firstBill.Rows(0).Item("ReceiptID")))
         End If
 
@@ -178,7 +178,7 @@ Module SaleXZReportModule
             If IsDBNull(lastBill.Rows(0).Item("ReceiptYear")) Then lastBill.Rows(0).Item("ReceiptYear") = 0
             If IsDBNull(lastBill.Rows(0).Item("ReceiptMonth")) Then lastBill.Rows(0).Item("ReceiptMonth") = 0
             If IsDBNull(lastBill.Rows(0).Item("ReceiptID")) Then lastBill.Rows(0).Item("ReceiptID") = 0
-            rightColumnText = pRoMiSeUtil.pRoMiSeUtil.GetReceiptHeader(CStr(lastBill.Rows(0).Item("DocumentTypeHeader")), CInt(lastBill.Rows(0).Item("ReceiptYear")), _
+            rightColumnText = pRoMiSeUtil.pRoMiSeUtil.GetReceiptHeader(CStr(lastBill.Rows(0).Item("DocumentTypeHeader")), FrontUtil.clsUtilData.POSResetReceiptType, CInt(lastBill.Rows(0).Item("ReceiptYear")), _
                                                     CInt(lastBill.Rows(0).Item("ReceiptMonth")), CStr(lastBill.Rows(0).Item("ReceiptID")))
         End If
         InsertSaleByProductDataIntoReportList(CreateSaleXZReportList, headerText, "", rightColumnText, SaleByProductReport_Data.SaleByProductLineType.LineType_Data)

@@ -1,5 +1,15 @@
 Module StockReportModule
 
+    ''' <summary>
+    ''' The NewReceiptData line-type codes the summary printout uses.
+    ''' </summary>
+    Friend Enum TextAlignment
+        Left = 1
+        Center = 3
+        Justify = 4
+        BlankLine = 8
+    End Enum
+
 #Region "Summary Stock Report"
     ''' <summary>
     ''' These values pick the level at which the print step separates blocks with blank lines.

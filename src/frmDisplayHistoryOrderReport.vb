@@ -886,7 +886,7 @@ Friend Class frmDisplayHistoryOrderReport
 
         ' The same property is split on "|", and its first field set to 1 shows both pay type
         ' columns. Any other or non-numeric first field hides them.
-        programPropertyCode = GetProgramPropertyValue(clsUtilData.POSProgramPropertyList, 127, 0)
+        programPropertyCode = GetProgramPropertyTextValue(clsUtilData.POSProgramPropertyList, 127, "")
         tempProgramProperty = Split(programPropertyCode, "|")
         If tempProgramProperty.Length > 0 Then
             If IsNumeric(tempProgramProperty(Me.DISPLAYDATA_PAYMENT)) = True Then

@@ -151,19 +151,18 @@ Partial Friend Class frmDisplayProductFromDepositTransactiont
         For i As Integer = 0 To productFromDepositReportList.Count - 1
             With productFromDepositReportList(i)
                 Select Case .LineType
-                    Case ProductFromDepositTransaction_Data.ProductDepositLineType.SpaceLine, _
-                     ProductFromDepositTransaction_Data.ProductDepositLineType.DoubleLine
-                        ' Space and double separator lines show as blank rows on screen.
+                    Case ProductFromDepositTransaction_Data.ProductDepositLineType.LineType_BlankLine, _
+                     ProductFromDepositTransaction_Data.ProductDepositLineType.LineType_Line
+                        ' Blank and separator lines show as blank rows on screen.
                         InsertDataIntoListview("", "", "", False)
-                    Case ProductFromDepositTransaction_Data.ProductDepositLineType.HaveItem
+                    Case ProductFromDepositTransaction_Data.ProductDepositLineType.LineType_Data
                         InsertDataIntoListview(.LeftColumn, .CenterColumn, .RightColumn, False)
-                    Case ProductFromDepositTransaction_Data.ProductDepositLineType.GrandTotalProductQty, _
-                     ProductFromDepositTransaction_Data.ProductDepositLineType.SubTotal, _
-                     ProductFromDepositTransaction_Data.ProductDepositLineType.GrandTotal
-                        ' Totals and subtotals are shown in red.
+                    Case ProductFromDepositTransaction_Data.ProductDepositLineType.LineType_NewDate, _
+                     ProductFromDepositTransaction_Data.ProductDepositLineType.LineType_NewDepositTransaction
+                        ' Date and customer headings are shown in red.
                         InsertDataIntoListview(.LeftColumn, .CenterColumn, .RightColumn, True)
-                    Case ProductFromDepositTransaction_Data.ProductDepositLineType.HaveDeposIdTitle, _
-                    ProductFromDepositTransaction_Data.ProductDepositLineType.CutAutoLine
+                    Case ProductFromDepositTransaction_Data.ProductDepositLineType.LineType_DepositTransaction, _
+                    ProductFromDepositTransaction_Data.ProductDepositLineType.LineType_NewGroup, ProductFromDepositTransaction_Data.ProductDepositLineType.LineType_NewDept
                         InsertDataIntoListview(.LeftColumn, .CenterColumn, .RightColumn, False)
                 End Select
             End With

@@ -205,8 +205,8 @@ Friend Class frmDisplayStockByEachDocumentType
         groupStockType(1) = 1
         groupStockType(2) = 2
 
-        'Read StockBy program property
-        materialStockBy = GetProgramPropertyValue(POSProgramPropertyList, POSEnumProperty.ProgramPropertyName.StockBy, POSEnumProperty.ProgramPropertyType.ReportProgramProperty)
+        'Read StockBy program property (56, as POSDisplayFrontReport.DisplayFrontStockReport reads it)
+        materialStockBy = GetProgramPropertyValue(POSProgramPropertyList, 56, 0)
         ' With StockBy equal to 2, the view uses the department setting and groups by department.
         ' Any other value uses the monthly setting and groups by material.
         If materialStockBy = 2 Then

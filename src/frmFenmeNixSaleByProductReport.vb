@@ -1,5 +1,6 @@
 Imports pRoMiSeUtil
 Imports FrontUtil
+Imports FrontUtil.clsUtilData
 
 Friend Class frmFenmeNixSaleByProductReport
     Inherits System.Windows.Forms.Form
@@ -178,17 +179,17 @@ Friend Class frmFenmeNixSaleByProductReport
 
             Select Case saleByProductData.LineType
                 ' Group and dept spacer lines become blank rows.
-                Case SaleByProductReport_Data.SaleByProductLineType.GroupSpace, SaleByProductReport_Data.SaleByProductLineType.DeptSpace
+                Case SaleByProductReport_Data.SaleByProductLineType.LineType_BlankLine, SaleByProductReport_Data.SaleByProductLineType.LineType_Line
                     InsertDataIntoListview("", "", "", False, False)
-                Case SaleByProductReport_Data.SaleByProductLineType.Data
+                Case SaleByProductReport_Data.SaleByProductLineType.LineType_Data
                     InsertDataIntoListview(saleByProductData.LeftColumn, saleByProductData.CenterColumn, saleByProductData.RightColumn, False, False)
                 ' Summary lines are shown in red.
-                Case SaleByProductReport_Data.SaleByProductLineType.AllGroupSummary, SaleByProductReport_Data.SaleByProductLineType.GroupSummary, SaleByProductReport_Data.SaleByProductLineType.DeptSummary, SaleByProductReport_Data.SaleByProductLineType.AllSale
+                Case SaleByProductReport_Data.SaleByProductLineType.LineType_Summary, SaleByProductReport_Data.SaleByProductLineType.LineType_GroupSummary, SaleByProductReport_Data.SaleByProductLineType.LineType_DeptSummary
                     InsertDataIntoListview(saleByProductData.LeftColumn, saleByProductData.CenterColumn, saleByProductData.RightColumn, True, False)
                 ' This line type is shown in green.
-                Case SaleByProductReport_Data.SaleByProductLineType.GroupAllSale
+                Case SaleByProductReport_Data.SaleByProductLineType.LineType_AllStockOnlyPayTypeSummary
                     InsertDataIntoListview(saleByProductData.LeftColumn, saleByProductData.CenterColumn, saleByProductData.RightColumn, True, True)
-                Case SaleByProductReport_Data.SaleByProductLineType.GroupHeader, SaleByProductReport_Data.SaleByProductLineType.DeptHeader
+                Case SaleByProductReport_Data.SaleByProductLineType.LineType_NewGroup, SaleByProductReport_Data.SaleByProductLineType.LineType_NewDept, SaleByProductReport_Data.SaleByProductLineType.LineType_NewStockOnlyPayType
                     InsertDataIntoListview(saleByProductData.LeftColumn, saleByProductData.CenterColumn, saleByProductData.RightColumn, False, False)
             End Select
 

@@ -157,24 +157,24 @@ Friend Class frmListPaymentNote
             With tempListPaymentPaymentNoteReportData
                 Select Case .LineType
 
-                    Case ListPaymentNoteReport_Data.PaymentNoteLineType.BlankLine, _
-                         ListPaymentNoteReport_Data.PaymentNoteLineType.SpaceLine
+                    Case ListPaymentNoteReport_Data.PaymentNoteLineType.LineType_BlankLine, _
+                         ListPaymentNoteReport_Data.PaymentNoteLineType.LineType_Line
                         Me.InsertDataIntoListview("", _
                                                   "", _
                                                   "", _
                                                   False)
-                    Case ListPaymentNoteReport_Data.PaymentNoteLineType.Data
+                    Case ListPaymentNoteReport_Data.PaymentNoteLineType.LineType_Data
                         Me.InsertDataIntoListview(.LeftColumn, _
                                                   .CenterColumn, _
                                                   .RightColumn, _
                                                   False)
-                    Case ListPaymentNoteReport_Data.PaymentNoteLineType.HeaderData
+                    Case ListPaymentNoteReport_Data.PaymentNoteLineType.LineType_NewPayment
                         Me.InsertDataIntoListview( _
                                                  .LeftColumn, _
                                                  .CenterColumn, _
                                                  .RightColumn, _
                                                  True)
-                    Case ListPaymentNoteReport_Data.PaymentNoteLineType.FooterData
+                    Case ListPaymentNoteReport_Data.PaymentNoteLineType.LineType_Summary
                         Me.InsertDataIntoListview( _
                                                   .LeftColumn, _
                                                   .CenterColumn, _

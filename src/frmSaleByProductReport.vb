@@ -155,25 +155,23 @@ Friend Class frmSaleByProductReport
         For i As Integer = 0 To saleByProductReportList.Count - 1
             reportData = saleByProductReportList.Item(i)
             Select Case reportData.LineType
-                ' The list view has no pages, so a page eject is shown as an empty row, like a
-                ' blank line.
-                Case SaleByProductReport_Data.SaleByProductLineType.PageEject, SaleByProductReport_Data.SaleByProductLineType.BlankLine
+                ' Blank and separator lines are shown as empty rows.
+                Case SaleByProductReport_Data.SaleByProductLineType.LineType_BlankLine, SaleByProductReport_Data.SaleByProductLineType.LineType_Line
                     InsertDataIntoListview("", "", "", False, False)
 
-                Case SaleByProductReport_Data.SaleByProductLineType.PayType
+                Case SaleByProductReport_Data.SaleByProductLineType.LineType_NewStockOnlyPayType
                     InsertDataIntoListview(reportData.LeftColumn, reportData.CenterColumn, reportData.RightColumn, False, False)
 
-                Case SaleByProductReport_Data.SaleByProductLineType.SummaryPayAmount, _
-                     SaleByProductReport_Data.SaleByProductLineType.PayAdd, SaleByProductReport_Data.SaleByProductLineType.PayReduce, _
-                     SaleByProductReport_Data.SaleByProductLineType.SubTotal
-                    ' Summary and subtotal rows are drawn in red. NetTotalAmount passes
+                Case SaleByProductReport_Data.SaleByProductLineType.LineType_Summary, _
+                     SaleByProductReport_Data.SaleByProductLineType.LineType_GroupSummary, SaleByProductReport_Data.SaleByProductLineType.LineType_DeptSummary
+                    ' Summary and subtotal rows are drawn in red. LineType_AllStockOnlyPayTypeSummary passes
                     ' isForPayType and is drawn in green instead.
                     InsertDataIntoListview(reportData.LeftColumn, reportData.CenterColumn, reportData.RightColumn, True, False)
 
-                Case SaleByProductReport_Data.SaleByProductLineType.NetTotalAmount
+                Case SaleByProductReport_Data.SaleByProductLineType.LineType_AllStockOnlyPayTypeSummary
                     InsertDataIntoListview(reportData.LeftColumn, reportData.CenterColumn, reportData.RightColumn, True, True)
 
-                Case SaleByProductReport_Data.SaleByProductLineType.AssetSaleData, SaleByProductReport_Data.SaleByProductLineType.HeaderDepartment
+                Case SaleByProductReport_Data.SaleByProductLineType.LineType_Data, SaleByProductReport_Data.SaleByProductLineType.LineType_NewGroup, SaleByProductReport_Data.SaleByProductLineType.LineType_NewDept
                     InsertDataIntoListview(reportData.LeftColumn, reportData.CenterColumn, reportData.RightColumn, False, False)
 
             End Select

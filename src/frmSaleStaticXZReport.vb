@@ -111,8 +111,8 @@ Friend Class frmSaleStaticXZReport
         Else
             ' SelectedIndex - 1 maps the combo back to the dtComputerName row, skipping the "All"
             ' entry at index 0.
-            reportComputerID = dtComputerName(Me.cboComputerName.SelectedIndex - 1)("ComputerID")
-            reportComputerName = dtComputerName(Me.cboComputerName.SelectedIndex - 1)("ComputerName")
+            reportComputerID = dtComputerName.Rows(Me.cboComputerName.SelectedIndex - 1)("ComputerID")
+            reportComputerName = dtComputerName.Rows(Me.cboComputerName.SelectedIndex - 1)("ComputerName")
         End If
 
         saleXZReportList = SaleXZReportModule.CreateSaleXZReportList( _
@@ -135,28 +135,26 @@ Friend Class frmSaleStaticXZReport
             saleXZReport = saleXZReportList(i)
             Select Case saleXZReport.LineType
 
-                Case SaleByProductReport_Data.SaleByProductLineType.FooterComputerTotalLine, _
-                     SaleByProductReport_Data.SaleByProductLineType.FooterGrandTotalLine
-                    ' Footer total lines show as blank separator rows; their column text is not
-                    ' displayed.
+                Case SaleByProductReport_Data.SaleByProductLineType.LineType_BlankLine, _
+                     SaleByProductReport_Data.SaleByProductLineType.LineType_Line
+                    ' Blank and separator lines show as empty rows.
                     InsertDataIntoListview("", "", "", False, False)
 
-                Case SaleByProductReport_Data.SaleByProductLineType.ProductDetailLine
+                Case SaleByProductReport_Data.SaleByProductLineType.LineType_Data
                     InsertDataIntoListview(saleXZReport.LeftColumn, saleXZReport.CenterColumn, saleXZReport.RightColumn, False, False)
 
-                Case SaleByProductReport_Data.SaleByProductLineType.SaleTypeTotalLine, _
-                     SaleByProductReport_Data.SaleByProductLineType.DayTotalLine, _
-                     SaleByProductReport_Data.SaleByProductLineType.MonthTotalLine, _
-                     SaleByProductReport_Data.SaleByProductLineType.ProductTypeTotalLine
+                Case SaleByProductReport_Data.SaleByProductLineType.LineType_GroupSummary, _
+                     SaleByProductReport_Data.SaleByProductLineType.LineType_DeptSummary, _
+                     SaleByProductReport_Data.SaleByProductLineType.LineType_Summary
                     ' Subtotal lines are shown in red.
                     InsertDataIntoListview(saleXZReport.LeftColumn, saleXZReport.CenterColumn, saleXZReport.RightColumn, True, False)
 
-                Case SaleByProductReport_Data.SaleByProductLineType.PayTypeDetailLine
+                Case SaleByProductReport_Data.SaleByProductLineType.LineType_NewStockOnlyPayType
                     ' Payment type lines are shown in green.
                     InsertDataIntoListview(saleXZReport.LeftColumn, saleXZReport.CenterColumn, saleXZReport.RightColumn, True, True)
 
-                Case SaleByProductReport_Data.SaleByProductLineType.ComputerNameHeaderLine, _
-                     SaleByProductReport_Data.SaleByProductLineType.GrandTotalValueLine
+                Case SaleByProductReport_Data.SaleByProductLineType.LineType_NewGroup, _
+                     SaleByProductReport_Data.SaleByProductLineType.LineType_NewDept
                     InsertDataIntoListview(saleXZReport.LeftColumn, saleXZReport.CenterColumn, saleXZReport.RightColumn, False, False)
             End Select
         Next
@@ -220,10 +218,10 @@ Friend Class frmSaleStaticXZReport
         Me.grbDisplaySaleReport.Text = FrontUtil.POSLanguageFunction.GetLanguageText(42, 6, "แสดงรายงาน")
 
         Select Case _reportType
-            Case SaleXZReportModule.XZReportType.XReportType
+            Case SaleXZReportModule.XZReportType.XReport
                 Me.Text = FrontUtil.POSLanguageFunction.GetLanguageText(42, 59, "Sale Static Report - POS X Reading Report")
 
-            Case SaleXZReportModule.XZReportType.ZReportType
+            Case SaleXZReportModule.XZReportType.ZReport
                 Me.Text = FrontUtil.POSLanguageFunction.GetLanguageText(42, 60, "Sale Static Report - POS Z Reading Report")
         End Select
     End Sub

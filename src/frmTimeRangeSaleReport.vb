@@ -164,14 +164,14 @@ Friend Class frmTimeRangeSaleReport
             ' get report data
             With timeRangeReportList(i)
                 Select Case .LineType
-                    Case TimeRangeSaleReport_Data.TimeRangeSaleLineType.EmptyLine_1, TimeRangeSaleReport_Data.TimeRangeSaleLineType.EmptyLine_2    ' empty line
+                    Case TimeRangeSaleReport_Data.TimeRangeSaleLineType.LineType_BlankLine, TimeRangeSaleReport_Data.TimeRangeSaleLineType.LineType_Line    ' empty line
                         Call InsertDataIntoListview("", "", "", False)
-                    Case TimeRangeSaleReport_Data.TimeRangeSaleLineType.TestLine, TimeRangeSaleReport_Data.TimeRangeSaleLineType.HeaderLine    ' header line
+                    Case TimeRangeSaleReport_Data.TimeRangeSaleLineType.LineType_AveragePerBill, TimeRangeSaleReport_Data.TimeRangeSaleLineType.LineType_AveragePerCustomer
                         Call InsertDataIntoListview(.LeftColumn, .CenterColumn, .RightColumn, False)
-                    Case TimeRangeSaleReport_Data.TimeRangeSaleLineType.ProductLine                                                            ' product first line
+                    Case TimeRangeSaleReport_Data.TimeRangeSaleLineType.LineType_SaleSummary
                         Call InsertDataIntoListview(.LeftColumn, "", .RightColumn, False)
-                    Case TimeRangeSaleReport_Data.TimeRangeSaleLineType.LineForm                                                               ' line form
-                        ' LineForm text is shown in the Detail column in red, with the number
+                    Case TimeRangeSaleReport_Data.TimeRangeSaleLineType.LineType_TimeRange
+                        ' The time range text is shown in the Detail column in red, with the number
                         ' columns left blank.
                         Call InsertDataIntoListview(.CenterColumn, "", "", True)
                 End Select
