@@ -418,7 +418,7 @@ Module ProductFromDepositReportModule
         End If
         ' The date is matched on the separate year, month and day columns, so the time of day
         ' plays no part.
-        condition &= " AND ViewYear = " & Year(depositDate) & " AND ViewMonth = " & Month(depositDate) & " AND ViewDay = " & Day(depositDate)
+        condition &= " AND ViewYear = " & Year(depositDate) & " AND ViewMonth = " & Month(depositDate) & " AND ViewDay = " & depositDate.Day
         drOrderDeposit = dtDeposit.Select(condition)
 
         If drOrderDeposit.Length = 0 Then

@@ -271,7 +271,7 @@ Module SaleXZReportModule
                 ' dropped.
                 Case SaleByProductReport_Data.SaleByProductLineType.LineType_NewDept
                     clsVariable.clsPrintReport._printReportList.Add(POSTypeClass.PrintReceiptOrder_Data.NewReceiptData(POSTypeClass.PrintReceiptOrderType.PrintType_CenterBitmapFontA, _
-                                POSTypeClass.PrintReceiptOrderLeftSpace.LeftSpace_1, data.LeftColumn, "", "", True))
+                                POSTypeClass.PrintReceiptOrderLeftSpace.LeftSpace_1, "", data.LeftColumn, "", True))
 
                 Case SaleByProductReport_Data.SaleByProductLineType.LineType_Header, SaleByProductReport_Data.SaleByProductLineType.LineType_Data, _
                         SaleByProductReport_Data.SaleByProductLineType.LineType_SubTotal

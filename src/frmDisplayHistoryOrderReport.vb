@@ -1050,10 +1050,10 @@ Friend Class frmDisplayHistoryOrderReport
                     ' on one line. Other function IDs print only the table, reference and time
                     ' lines.
                     Case 1, 2, 6, 7, 27, 28
-                        clsVariable.clsPrintReport._printReportList.Add(PrintReceiptOrder_Data.NewReceiptData(5, 5, itemData.ProductName, Format(itemData.MoveAmount, clsUtilData.StringFormat_Amount), Format(itemData.AfterAmount, clsUtilData.StringFormat_Amount)))
+                        clsVariable.clsPrintReport._printReportList.Add(PrintReceiptOrder_Data.NewReceiptData(4, 5, itemData.ProductName, Format(itemData.MoveAmount, clsUtilData.StringFormat_Amount), Format(itemData.AfterAmount, clsUtilData.StringFormat_Amount)))
 
                     Case 10, 13, 31
-                        clsVariable.clsPrintReport._printReportList.Add(PrintReceiptOrder_Data.NewReceiptData(5, 5, itemData.ProductName, Format(itemData.MoveAmount, clsUtilData.StringFormat_Amount), Format(itemData.AfterAmount, clsUtilData.StringFormat_Amount)))
+                        clsVariable.clsPrintReport._printReportList.Add(PrintReceiptOrder_Data.NewReceiptData(4, 5, itemData.ProductName, Format(itemData.MoveAmount, clsUtilData.StringFormat_Amount), Format(itemData.AfterAmount, clsUtilData.StringFormat_Amount)))
                 End Select
 
                 clsVariable.clsPrintReport._printReportList.Add(PrintReceiptOrder_Data.NewReceiptData(5, 5, itemData.MoveDateTime, "", itemData.MoveStaffCode & " " & itemData.MoveStaffFirstName))

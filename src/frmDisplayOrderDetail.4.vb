@@ -1,5 +1,4 @@
 Imports POSDBSQLFront.POSUtilSQL
-Imports POSTypeClass.CalculateDiscountProductBy
 Imports FrontUtil
 Imports pRoMiSeUtil.pRoMiSeUtil
 

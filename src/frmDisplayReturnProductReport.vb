@@ -460,7 +460,7 @@ Friend Class frmDisplayReturnProductReport
             ' Print New line and print Summary Header
             clsVariable.clsPrintReport._printReportList.Add(PrintReceiptOrder_Data.NewReceiptData(6, _
                                       5, "", "", ""))
-            clsVariable.clsPrintReport._printReportList.Add(PrintReceiptOrder_Data.NewReceiptData(5, _
+            clsVariable.clsPrintReport._printReportList.Add(PrintReceiptOrder_Data.NewReceiptData(3, _
                                     5, "", FrontUtil.POSLanguageFunction.GetLanguageText(41, 20, "สรุปการคืนสินค้าตามตัวสินค้า"), "", True))
         End If
 
