@@ -63,10 +63,32 @@ CREATE TABLE CompanyProfile (
     AccountingCode varchar(50) NULL
 );
 
+-- The columns after Deleted are the computer's settings, which the front program loads into
+-- POSComputerProperty.
 CREATE TABLE ComputerName (
     ComputerID int NOT NULL PRIMARY KEY,
     ComputerName varchar(50) NULL,
-    Deleted tinyint NOT NULL DEFAULT 0
+    Deleted tinyint NOT NULL DEFAULT 0,
+    RegistrationNumber varchar(50) NULL,
+    RecordInOrderBook tinyint NOT NULL DEFAULT 0,
+    PrintBillDetail tinyint NOT NULL DEFAULT 1,
+    RePrintBillOption tinyint NOT NULL DEFAULT 1
+);
+
+-- Shop settings the front program loads into POSShopProperty (open and close hours are datetime:
+-- the reports read them as dates)
+CREATE TABLE ShopData (
+    ShopID int NOT NULL PRIMARY KEY,
+    OpenHour datetime NULL,
+    CloseHour datetime NULL,
+    HasCheckerSystem tinyint NOT NULL DEFAULT 0,
+    PrintVATInReceipt tinyint NOT NULL DEFAULT 0,
+    DisplayReceiptVATableType tinyint NOT NULL DEFAULT 0
+);
+
+-- The one row of main settings the front program loads into POSMainProperty
+CREATE TABLE MainProperty (
+    FrontSystemType int NOT NULL DEFAULT 0
 );
 
 CREATE TABLE ComputerAccess (
@@ -268,7 +290,6 @@ CREATE TABLE OrderDetailFront (
     OrderDetailID int NOT NULL,
     ProductID int NOT NULL DEFAULT 0,
     OtherFoodName varchar(100) NULL,
-    OtherProductGroupID int NOT NULL DEFAULT 0,
     ProductSetType int NOT NULL DEFAULT 0,
     Amount decimal(18,4) NOT NULL DEFAULT 0,
     Price decimal(18,4) NOT NULL DEFAULT 0,
@@ -703,4 +724,16 @@ CREATE TABLE ErrorDetail (
     ErrorID int NOT NULL AUTO_INCREMENT PRIMARY KEY,
     ErrorDateTime datetime NULL,
     ErrorText text NULL
+);
+
+-- Sessions of each POS computer, read by the POSSessionModule stand-in (stubs/POSSessionModule.vb).
+CREATE TABLE SessionEnddayDetail (
+    SessionID INT NOT NULL,
+    ComputerID INT NOT NULL,
+    SessionDate DATE NOT NULL,
+    OpenSessionDateTime DATETIME NOT NULL,
+    CloseSessionDateTime DATETIME NULL,
+    CloseStaffID INT NULL,
+    PRIMARY KEY (SessionID, ComputerID),
+    KEY IX_SessionEnddayDetail_Date (ComputerID, SessionDate)
 );

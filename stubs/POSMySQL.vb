@@ -33,6 +33,9 @@ Namespace POSMySQL.POSControl
         ' The connection is opened when it comes in closed and is then left open for the next
         ' call, as the front program keeps one connection open for the whole report.
         Private Function NewCommand(ByVal sql As String, ByVal conn As MySqlConnection, ByVal parameters() As MySqlParameter) As MySqlCommand
+            If conn.State = ConnectionState.Broken Then
+                conn.Close()
+            End If
             If conn.State <> ConnectionState.Open Then
                 conn.Open()
             End If

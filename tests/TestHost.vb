@@ -6,7 +6,7 @@ Imports FrontUtil
 
 ''' <summary>
 ''' Does the front program's part for the tests: one connection (POS_DB_CONNECTION), empty tables
-''' with one shop, computer and staff, the globals the front program sets, and the OPOS printer
+''' with one shop (2), computer (1) and staff (1), the globals the front program sets, and the OPOS printer
 ''' stand-in, whose text file shows what a report printed.
 ''' </summary>
 Friend Module TestHost
@@ -32,7 +32,8 @@ Friend Module TestHost
     End Sub
 
     ''' <summary>
-    ''' Empties every table, adds shop 1 ("Shop One", branch BR1) reached from computer 1, staff 1,
+    ''' Empties every table, adds shop 2 ("Shop One", branch BR1; the shop lists leave out level 1)
+    ''' reached from computer 1, staff 1,
     ''' then runs the given statements and sets the globals (business day 2026-12-15).
     ''' </summary>
     Friend Sub Reset(ByVal ParamArray statements() As String)
@@ -40,17 +41,17 @@ Friend Module TestHost
             Exec("DELETE FROM " & CStr(row(0)))
         Next
         Exec("INSERT INTO Staffs (StaffID, StaffCode, StaffFirstName, StaffLastName, StaffRoleID) VALUES (1, 'S01', 'Ann', 'Lee', 1)",
-             "INSERT INTO ProductLevel (ProductLevelID, ProductLevelCode, ProductLevelName, IsShop) VALUES (1, 'SH1', 'Shop One', 1)",
-             "INSERT INTO CompanyProfile (CompanyID, AccountingCode) VALUES (1, 'BR1')",
+             "INSERT INTO ProductLevel (ProductLevelID, ProductLevelCode, ProductLevelName, IsShop) VALUES (2, 'SH1', 'Shop One', 1)",
+             "INSERT INTO CompanyProfile (CompanyID, AccountingCode) VALUES (2, 'BR1')",
              "INSERT INTO ComputerName (ComputerID, ComputerName) VALUES (1, 'POS1')",
-             "INSERT INTO ComputerAccess (ComputerID, ProductLevelID) VALUES (1, 1)")
+             "INSERT INTO ComputerAccess (ComputerID, ProductLevelID) VALUES (1, 2)")
         Exec(statements)
 
         clsUtilData.POSComputerID = 1
-        clsUtilData.POSShopID = 1
+        clsUtilData.POSShopID = 2
         clsUtilData.POSCurrentDate = New Date(2026, 12, 15)
         clsUtilData.POSExportMemberTextFileWhenFinishPayment = 0
-        clsUtilData.POSProgramPropertyList = DBUtil.List("SELECT PropertyID, PropertyValue, PropertyTextValue FROM ProgramPropertyValue WHERE ProgramTypeID = 1 AND KeyID = 1", Connection)
+        clsUtilData.POSProgramPropertyList = DBUtil.List("SELECT PropertyID, PropertyValue, PropertyTextValue FROM ProgramPropertyValue WHERE ProgramTypeID = 1 AND KeyID = 2", Connection)
         clsUtilData.dtOrderTransactionField = DBUtil.List("SHOW FIELDS FROM OrderTransaction", Connection)
         clsUtilData.dtHistoryOfChangeDetailField = DBUtil.List("SHOW FIELDS FROM HistoryOfChangeDetailSubmitOrder", Connection)
         clsUtilData.dtHistoryOfMoveOrderDetailField = DBUtil.List("SHOW FIELDS FROM HistoryOfMoveOrderDetail", Connection)
