@@ -176,8 +176,8 @@ Partial Friend Class FrontReportSQL
                 groupStockField = " m.MaterialGroupID, m.MaterialGroupCode, m.MaterialGroupName, m.MaterialDeptID, m.MaterialDeptCode, m.MaterialDeptName,  Sum(sr.MaterialAmount) as MaterialAmount, Min(m.MaterialOrdering) as MaterialOrdering "
                 groupStockBy2 = "Group By m.MaterialGroupID, m.MaterialGroupCode, m.MaterialGroupName, m.MaterialDeptID, m.MaterialDeptCode, m.MaterialDeptName "
             Case Else
-                groupStockField = " m.*, sr.MaterialAmount "
-                groupStockBy2 = " "
+                groupStockField = " m.*, Sum(sr.MaterialAmount) as MaterialAmount "
+                groupStockBy2 = "Group By m.MaterialOrdering "
         End Select
         ' On the 1st, opening stock comes only from type 10 rows. On any other day, it is every
         ' row dated before viewSaleDate.

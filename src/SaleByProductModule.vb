@@ -662,7 +662,7 @@ Module SaleByProductModule
                         '------------------------------------------------------------------------------------------------------
 
                     Else
-                        InsertProductGroupingByDeptDetailFromDataRow(saleByProductList, dtOrderDetail, intDeptID, strDeptName, displayOnlyAmount, dclDeptAmount, dclDeptTotalPrice, dclDeptSalePrice, dclTotalPrice, dclSalePrice, dclDiscount)
+                        InsertProductGroupingByDeptDetailFromDataRow(saleByProductList, dtOrderDetail, intDeptID, dtStockOnlyByPaytype.Rows(i)("StockOnlyPayTypeID"), strDeptName, displayOnlyAmount, dclDeptAmount, dclDeptTotalPrice, dclDeptSalePrice, dclTotalPrice, dclSalePrice, dclDiscount)
                     End If
 
                     '------------------------------------------------------------------------------------------------------------
@@ -1189,6 +1189,7 @@ Module SaleByProductModule
     ''' <param name="saleByProductList">List of product detail to insert into report</param>
     ''' <param name="dtData">Data table of product detail (+set +combine)</param>
     ''' <param name="deptID">Dept ID to get only this in table</param>
+    ''' <param name="stockOnlyPayTypeID">Stock-only pay type of the current pass (0 when not split)</param>
     ''' <param name="deptName">Ready name for display</param>
     ''' <param name="displayOnlyAmount"></param>
     ''' <param name="dclDeptAmount"></param>
@@ -1198,7 +1199,7 @@ Module SaleByProductModule
     ''' <param name="dclSalePrice"></param>
     ''' <param name="dclDiscount"></param>
     ''' <remarks></remarks>
-    Private Sub InsertProductGroupingByDeptDetailFromDataRow(ByRef saleByProductList As List(Of SaleByProductReport_Data), ByVal dtData As DataTable, ByVal deptID As Integer, ByVal deptName As String, ByVal displayOnlyAmount As Boolean, ByRef dclDeptAmount As Decimal, ByRef dclDeptTotalPrice As Decimal, ByRef dclDeptSalePrice As Decimal, ByRef dclTotalPrice As Decimal, ByRef dclSalePrice As Decimal, ByRef dclDiscount As Decimal)
+    Private Sub InsertProductGroupingByDeptDetailFromDataRow(ByRef saleByProductList As List(Of SaleByProductReport_Data), ByVal dtData As DataTable, ByVal deptID As Integer, ByVal stockOnlyPayTypeID As Integer, ByVal deptName As String, ByVal displayOnlyAmount As Boolean, ByRef dclDeptAmount As Decimal, ByRef dclDeptTotalPrice As Decimal, ByRef dclDeptSalePrice As Decimal, ByRef dclTotalPrice As Decimal, ByRef dclSalePrice As Decimal, ByRef dclDiscount As Decimal)
 
         Dim drFilteredMainData As DataRow()
 
@@ -1214,7 +1215,7 @@ Module SaleByProductModule
         Dim dclGroupByDeptDisplayTotalPrice As Decimal
         Dim dclGroupByDeptDisplaySalePrice As Decimal
 
-        drFilteredMainData = dtData.Select("ProductDeptID = " & deptID)
+        drFilteredMainData = dtData.Select("ProductDeptID = " & deptID & " AND StockOnlyPayTypeID = " & stockOnlyPayTypeID)
 
         For intOrderDetailIndex As Integer = 0 To drFilteredMainData.Length - 1
             '----------------------------------------------------------------------------------------------
@@ -1246,7 +1247,7 @@ Module SaleByProductModule
         For intArrayUnitIndex As Integer = 0 To arrUnitList.Length - 1
             '----------------------------------------------------------------------------------------------
             'Select data by unit
-            drFilteredMainData = dtData.Select("ProductDeptID = " & deptID & " AND ProductUnitName = '" & ReplaceSuitableStringForSQL(arrUnitList(intArrayUnitIndex)) & "'")
+            drFilteredMainData = dtData.Select("ProductDeptID = " & deptID & " AND StockOnlyPayTypeID = " & stockOnlyPayTypeID & " AND ProductUnitName = '" & ReplaceSuitableStringForSQL(arrUnitList(intArrayUnitIndex)) & "'")
 
             'clear value
             dclGroupByDeptDisplayAmount = 0
@@ -1397,6 +1398,7 @@ Module SaleByProductModule
                 Case SaleByProductReport_Data.SaleByProductLineType.LineType_Summary
                     'Add line Data at 1st time start summary area
                     clsVariable.clsPrintReport._printReportList.Add(PrintReceiptOrder_Data.NewReceiptData(6, 5, "", "", ""))
+                    clsVariable.clsPrintReport._printReportList.Add(PrintReceiptOrder_Data.NewReceiptData(4, 5, drSaleByProductReportData.LeftColumn, drSaleByProductReportData.CenterColumn, drSaleByProductReportData.RightColumn, "", False, 0, 0, 1))
 
                 Case SaleByProductReport_Data.SaleByProductLineType.LineType_DoubleLine
                     clsVariable.clsPrintReport._printReportList.Add(PrintReceiptOrder_Data.NewReceiptData(8, 5, "", "", ""))

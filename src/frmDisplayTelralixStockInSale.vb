@@ -105,19 +105,15 @@ Partial Friend Class frmDisplayTelralixStockInSale
             End If
 
             If (isAddMaterialGroup = True) Then
-                ' The first row never flushes a total. The last row always does, and so does any
-                ' department change in between.
+                ' The first row never flushes a total. A department change does, and the
+                ' department that ends the table is flushed after the loop.
                 If (i = 0) Then
                     isAddMaterialDepartment = False
                 Else
-                    If (i = (dtbData.Rows.Count - 1)) Then
+                    If (oldMaterialDeptID <> dtbData.Rows(i)("MaterialDeptID")) Then
                         isAddMaterialDepartment = True
                     Else
-                        If (oldMaterialDeptID <> dtbData.Rows(i)("MaterialDeptID")) Then
-                            isAddMaterialDepartment = True
-                        Else
-                            isAddMaterialDepartment = False
-                        End If
+                        isAddMaterialDepartment = False
                     End If
                 End If
 
@@ -207,6 +203,14 @@ Partial Friend Class frmDisplayTelralixStockInSale
                 InsertFrontSaleStockIntoReportList(dtbData.Rows(i)("MaterialGroupID"), dtbData.Rows(i)("MaterialGroupCode"), dtbData.Rows(i)("MaterialGroupName"), dtbData.Rows(i)("MaterialGroupType"), dtbData.Rows(i)("MaterialDeptID"), CStr(dtbData.Rows(i)("MaterialDeptCode")), CStr(dtbData.Rows(i)("MaterialDeptName")), dtbData.Rows(i)("MaterialID"), CStr(dtbData.Rows(i)("MaterialCode")), CStr(dtbData.Rows(i)("MaterialName")), saleAmountText, afterBalance, previousBalance, chkDisplayAllMaterial.Checked)
             End If
         Next
+        ' A department of summed type 1 rows that ends the table is flushed here, after its last row.
+        Dim lastRow As Integer = dtbData.Rows.Count - 1
+        If (lastRow >= 0) AndAlso (dtbData.Rows(lastRow)("MaterialGroupType") = 1) Then
+            previousBalance = Format(currentMaterialAmount, clsUtilData.StringFormat_Amount)
+            afterBalance = Format(saleAmount, clsUtilData.StringFormat_Amount)
+            saleAmountText = Format(currentMaterialAmount - saleAmount, clsUtilData.StringFormat_Amount)
+            InsertFrontSaleStockIntoReportList(dtbData.Rows(lastRow)("MaterialGroupID"), dtbData.Rows(lastRow)("MaterialGroupCode"), dtbData.Rows(lastRow)("MaterialGroupName"), 1, oldMaterialDeptID, displayMaterialDeptCode, displayMaterialDeptName, 1, "", "", saleAmountText, afterBalance, previousBalance, chkDisplayAllMaterial.Checked)
+        End If
         DisplaySaleStockReportListInListview()
     End Sub
 

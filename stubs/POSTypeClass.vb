@@ -258,10 +258,11 @@ Namespace POSTypeClass
     End Enum
 
     ''' <summary>
-    ''' OrderTransaction.TransactionStatusID: 11 is a paid, closed bill.
+    ''' OrderTransaction.TransactionStatusID of a paid sale bill (the sale reports send 2 for
+    ''' sales and 11 for stock-only bills).
     ''' </summary>
     Public Enum OrderTransactionStatus
-        Status_ClosingBilled = 11
+        Status_ClosingBilled = 2
     End Enum
 
     ''' <summary>

@@ -49,6 +49,7 @@ Friend Module TestHost
 
         clsUtilData.POSComputerID = 1
         clsUtilData.POSShopID = 2
+        clsUtilData.POSStaffData = New POSTypeClass.Data_StaffDetail With {.iStaffID = 1, .szStaffCode = "S01", .szStaffFirstName = "Ann"}
         clsUtilData.POSCurrentDate = New Date(2026, 12, 15)
         clsUtilData.POSExportMemberTextFileWhenFinishPayment = 0
         clsUtilData.POSProgramPropertyList = DBUtil.List("SELECT PropertyID, PropertyValue, PropertyTextValue FROM ProgramPropertyValue WHERE ProgramTypeID = 1 AND KeyID = 2", Connection)
