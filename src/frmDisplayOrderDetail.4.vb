@@ -264,7 +264,7 @@ Partial Friend Class frmDisplayOrderDetail
                         If IsTimeBetween(dtServerDate, startTime, endTime) = True Then
                             Dim _timeSpan As TimeSpan
                             _timeSpan = endTime.Subtract(dtServerDate)
-                            dtDisplaySpaOrderDetail.Rows(j)("RemainingTime") = _timeSpan.Seconds
+                            dtDisplaySpaOrderDetail.Rows(j)("RemainingTime") = _timeSpan.TotalSeconds
                         Else
                             dtDisplaySpaOrderDetail.Rows(j)("RemainingTime") = -1
                         End If
@@ -328,7 +328,7 @@ Partial Friend Class frmDisplayOrderDetail
                             lvItem.SubItems.Add(timeSpan.Hours & " ช.ม.:" & timeSpan.Minutes & " นาที")
                             ' The value is written back into the view's row, and the running item
                             ' is shown in blue.
-                            dvOrder(i)("RemainingTime") = timeSpan.Seconds
+                            dvOrder(i)("RemainingTime") = timeSpan.TotalSeconds
                             lvItem.ForeColor = Color.Blue
                         Else
                             lvItem.SubItems.Add("")
