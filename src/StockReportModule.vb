@@ -7,7 +7,7 @@ Module StockReportModule
         Left = 1
         Center = 3
         Justify = 4
-        BlankLine = 8
+        BlankLine = 6
     End Enum
 
 #Region "Summary Stock Report"

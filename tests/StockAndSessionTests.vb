@@ -20,10 +20,10 @@ Public Class StockAndSessionTests
     Private Shared ReadOnly Rule As New String("-"c, 42)
     Private Shared ReadOnly Day As New Date(2026, 12, 14)
 
-    ''' <summary>The printed lines below the first rule in ASCII, single-spaced, joined by "/".</summary>
+    ''' <summary>The printed lines below the print date in ASCII, single-spaced, joined by "/".</summary>
     Private Shared Function PrintedBody() As String
         Dim lines = TestHost.PrintedText().Split(CChar(vbLf)).Select(Function(l) Regex.Replace(Regex.Replace(l, "[^\x20-\x7E]", ""), " +", " ").Trim())
-        Return String.Join("/", lines.SkipWhile(Function(l) l <> Rule).Skip(1).Where(Function(l) l <> ""))
+        Return String.Join("/", lines.SkipWhile(Function(l) Not l.StartsWith("Print Date")).Skip(1).Where(Function(l) l <> ""))
     End Function
 
     Private Shared Function Find(Of T As Control)(ByVal form As Form, ByVal name As String) As T
@@ -127,7 +127,7 @@ Public Class StockAndSessionTests
             {":Dry/" & rice, Sub() report.PrintSummaryStockByDocumentTypeReport_GroupByMaterialGroupListMaterialFromDailylyStock(3, "Store", Day, 1)},
             {":Dry/" & both, Sub() report.PrintSummaryStockByDocumentTypeReport_GroupByMaterialGroupListMaterialFromViewStockStock(3, "Store", Day, 1)},
             {":Dry/:Flour/" & both, Sub() report.PrintSummaryStockByDocumentTypeReport_GroupByMaterialDeptListMaterialFromViewStockStock(3, "Store", Day, 1)},
-            {":Dry/:Flour/Wheat/" & wheat & "/" & Rule & "/Rice/" & rice, Sub() report.PrintSummaryStockByDocumentTypeReport_GroupByMaterialListMaterialFromViewStockStock(3, "Store", Day, 1)}}
+            {":Dry/:Flour/Wheat/" & wheat & "/Rice/" & rice, Sub() report.PrintSummaryStockByDocumentTypeReport_GroupByMaterialListMaterialFromViewStockStock(3, "Store", Day, 1)}}
         For Each expected In calls
             IO.File.Delete(TestHost.OposFile)
             expected.Value.Invoke()
