@@ -13,11 +13,7 @@ Class Data_ProductInDepositReport
     Public CommentList As New List(Of Data_CommentProductInDepositReport)
     Public ProductInLink As New List(Of Data_ProductInFlexInDepositReport)
 
-    ''' <summary>
-    ''' The quantity arrives as Integer and widens to the Decimal TotalAmount, so fractional
-    ''' quantities cannot come through this helper; the flex-set helper takes a Decimal.
-    ''' </summary>
-    Public Shared Function NewProductInDeposit(ByVal productID As Integer, ByVal productCode As String, ByVal productName As String, ByVal productSetType As Integer, ByVal amount As Integer) As Data_ProductInDepositReport
+    Public Shared Function NewProductInDeposit(ByVal productID As Integer, ByVal productCode As String, ByVal productName As String, ByVal productSetType As Integer, ByVal amount As Decimal) As Data_ProductInDepositReport
         Dim newProduct As New Data_ProductInDepositReport
 
         newProduct.ProductID = productID

@@ -188,12 +188,13 @@ Module ProductFromDepositReportModule
 
                     oldViewDate = CDate(transDataTable.Rows(tranIndex).Item("ViewDate"))
                     ' isNewPage stops the group header from adding a blank line right after the
-                    ' date line. Resetting both IDs to -1 makes the first group and department of
-                    ' each date print a header, even if their IDs match the last ones of the
+                    ' date line. Resetting the IDs to -1 makes the first group, department and
+                    ' product of each date print, even if they match the last ones of the
                     ' previous date.
                     isNewPage = True
                     oldProductGroupID = -1
                     oldProductDeptID = -1
+                    oldProductID = -1
 
                 End If
                 ' A group change adds at most one blank line. The group name is stored here and
@@ -616,7 +617,7 @@ Module ProductFromDepositReportModule
     ''' <summary>
     ''' Turns report lines into printer lines. In product view, or in customer view without
     ''' per-customer paging, everything goes into one list with a heading block. Otherwise a new
-    ''' list starts at each pickup-time line.
+    ''' list starts at each customer's name line.
     ''' </summary>
     Private Function PrepareDataForPrintReportToPrint(ByVal clsVariable As ClassGlobalVariable, _
                                                             ByVal reportShopName As String, _
@@ -722,14 +723,14 @@ Module ProductFromDepositReportModule
             ' different part from the same product part is This part have to follow customer of report.
 
             dtPrintData = New List(Of POSTypeClass.PrintReceiptOrder_Data)
-            ' In per-customer mode each pickup-time line starts a new list, and each list becomes
-            ' its own print call. If no such line exists, the result is empty and nothing is
-            ' printed.
+            ' In per-customer mode each customer's name line starts a new list, and each list
+            ' becomes its own print call. If no such line exists, the result is empty and nothing
+            ' is printed.
             For index As Integer = 0 To productFromDepositReportList.Count - 1
                 saleProduct = productFromDepositReportList(index)
 
                 Select Case saleProduct.LineType
-                    Case ProductFromDepositTransaction_Data.ProductDepositLineType.LineType_DepositTransaction
+                    Case ProductFromDepositTransaction_Data.ProductDepositLineType.LineType_NewDepositTransaction
 
                         dtPrintData = New List(Of POSTypeClass.PrintReceiptOrder_Data)
                         printReportList.Add(dtPrintData)
@@ -740,7 +741,9 @@ Module ProductFromDepositReportModule
                             showHeader = FrontUtil.POSLanguageFunction.GetLanguageText(POSLanguageType.Language_ProductSaleReport, 32, "Branch :") & " " & reportBranchName
                         End If
                         showHeader = FrontUtil.POSLanguageFunction.GetLanguageText(POSLanguageType.Language_ProductSaleReport, 24, "Print Date") & " " & pRoMiSeUtil.pRoMiSeUtil.FormatDateTimeForDisplay(POSUtilSQL.GetServerCurrentDateTime(clsVariable.reportDBUtil, clsVariable.reportConn), clsUtilData.StringFormat_PrintReceiptDateTime, clsUtilData.CurrentCultureString)
-                        ' The pickup-time line is the first line of each customer's page.
+                        ' The name line is the first line of each customer's page.
+                        dtPrintData.Add(POSTypeClass.PrintReceiptOrder_Data.NewReceiptData(1, 1, saleProduct.LeftColumn, "", "", True))
+                    Case ProductFromDepositTransaction_Data.ProductDepositLineType.LineType_DepositTransaction
                         dtPrintData.Add(POSTypeClass.PrintReceiptOrder_Data.NewReceiptData(9, 4, saleProduct.LeftColumn, "", "", True))
 
                     Case ProductFromDepositTransaction_Data.ProductDepositLineType.LineType_BlankLine
@@ -749,7 +752,7 @@ Module ProductFromDepositReportModule
                         dtPrintData.Add(POSTypeClass.PrintReceiptOrder_Data.NewReceiptData(8, 5, "", "", ""))
                     Case ProductFromDepositTransaction_Data.ProductDepositLineType.LineType_NewDate
                         dtPrintData.Add(POSTypeClass.PrintReceiptOrder_Data.NewReceiptData(1, 5, saleProduct.LeftColumn, "", "", True))
-                    Case ProductFromDepositTransaction_Data.ProductDepositLineType.LineType_NewDept, ProductFromDepositTransaction_Data.ProductDepositLineType.LineType_NewDepositTransaction
+                    Case ProductFromDepositTransaction_Data.ProductDepositLineType.LineType_NewDept
                         dtPrintData.Add(POSTypeClass.PrintReceiptOrder_Data.NewReceiptData(1, 1, saleProduct.LeftColumn, "", "", True))
                     Case ProductFromDepositTransaction_Data.ProductDepositLineType.LineType_Header
                         dtPrintData.Add(POSTypeClass.PrintReceiptOrder_Data.NewReceiptData(9, 5, saleProduct.LeftColumn, "", "", False))
