@@ -68,19 +68,6 @@ Namespace COPTRLib
             Return OPOS_SUCCESS
         End Function
 
-        Public Function ReleaseDevice() As Integer
-            If Not isClaimed Then Return OPOS_E_NOTCLAIMED
-            isClaimed = False
-            Return OPOS_SUCCESS
-        End Function
-
-        Public Function Close() As Integer
-            If Not isOpened Then Return OPOS_E_CLOSED
-            isClaimed = False
-            isOpened = False
-            Return OPOS_SUCCESS
-        End Function
-
         ''' <summary>
         ''' Starts (PTR_TP_TRANSACTION, 11) or ends and prints (PTR_TP_NORMAL, 12) a transaction:
         ''' lines printed in between are held and written together at the end.

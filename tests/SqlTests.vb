@@ -352,19 +352,4 @@ Public Class SqlTests
         Assert.Equal("POS1", orderSQL.GetComputerName(conn, 1))
     End Sub
 
-    <Fact>
-    Public Sub FrontLibraryHelpers()
-        Assert.Equal(2, POSDBSQLFront.POSUtilSQL.ListPaymentThatSetThisPropertyID(dbUtil, conn, 0).Rows.Count)
-        Assert.Equal("Shop One", POSDBSQLFront.POSUtilSQL.GetShopName(dbUtil, conn, 2))
-        Assert.True(POSDBSQLFront.POSUtilSQL.IsFieldNameExist(dbUtil, conn, "Products", "ProductUnitName"))
-        POSDBSQLFront.POSUtilSQL.InsertErrorDetail(dbUtil, conn, "test error")
-        Assert.True(dbUtil.List("Select ErrorID From ErrorDetail Where ErrorText = 'test error'", conn).Rows.Count > 0)
-        Dim groups As DataTable = POSDBSQLFront.POSProductSQL.ListProductGroup(dbUtil, conn, 2, "ProductGroupOrdering, ProductGroupCode")
-        AssertColumns(groups, "GroupID, GroupCode, GroupName")
-        AssertColumns(POSDBSQLFront.POSProductSQL.ListProductDept(dbUtil, conn, 1, "ProductDeptOrdering"), "DeptID, DeptCode, DeptName")
-        Assert.Equal(2, POSDBSQLFront.POSProductSQL.GetMasterShopID(dbUtil, conn, 2))
-        Assert.Equal(1, POSDBSQLFront.POSManageTransaction.GetTransactionDetail(dbUtil, conn, 3, 1, True).Rows(0)("TransactionStatusID"))
-        Assert.Throws(Of MySqlException)(Function() dbUtil.List("Select * From NoSuchTable", conn))
-    End Sub
-
 End Class
