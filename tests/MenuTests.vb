@@ -1,13 +1,26 @@
 Public Class MenuTests
 
     <Fact>
-    Public Sub MenuButtonOpensItsReport()
+    Public Sub EveryMenuButtonOpensItsReport()
         TestHost.Reset()
-        Dim opened As Form = Nothing
+        Dim expected As New Dictionary(Of String, String) From {
+            {"xcmdOrderDetailForCompleteTransaction", "frmDisplayOrderDetail"}, {"xcmdHistoryOfOrder", "frmDisplayHistoryOrderReport"},
+            {"xcmdPrintBillDetail", "frmDisplayReprintBillReport"}, {"xcmdFrontStock", "frmDisplayStockInSale"},
+            {"xcmdSummaryStockByDocumentType", "frmDisplayStockByEachDocumentType"}, {"xcmdOrderBookRecord", "frmDisplayOrderBookRecordReport"},
+            {"xcmdReturnProduct", "frmDisplayReturnProductReport"}, {"xcmdTelralixFrontStock", "frmDisplayTelralixStockInSale"},
+            {"xcmdSaleByProduct", "frmSaleByProductReport"}, {"xcmdListPaymentNote", "frmListPaymentNote"},
+            {"xcmdSaleByTimeRange", "frmTimeRangeSaleReport"}, {"xcmdProductFromDeposit", "frmDisplayProductFromDepositTransactiont"},
+            {"xcmdXReading", "frmSaleStaticXZReport"}, {"xcmdZReading", "frmSaleStaticXZReport"},
+            {"xcmdCompleteSession", "SessionListForm"}, {"xcmdAllSessionInOneDay", "SessionListForm"}}
+        Dim opened As New Dictionary(Of String, String)
         TestHost.WithDialog(Sub() TestHost.NewReport().DisplayFrontReportForm(),
-                            Sub(menu) TestHost.WithDialog(Sub() DirectCast(menu, POSFrontReport.frmMainSelectReport).xcmdListPaymentNote.PerformClick(),
-                                                          Sub(report) opened = report))
-        Assert.IsType(Of POSFrontReport.frmListPaymentNote)(opened)
+                            Sub(menu)
+                                For Each buttonName As String In expected.Keys
+                                    Dim button As Button = DirectCast(menu.Controls.Find(buttonName, True)(0), Button)
+                                    TestHost.WithDialog(Sub() button.PerformClick(), Sub(report) opened(buttonName) = report.GetType().Name)
+                                Next
+                            End Sub)
+        Assert.Equal(expected, opened)
     End Sub
 
 End Class
