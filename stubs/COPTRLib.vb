@@ -100,8 +100,7 @@ Namespace COPTRLib
                 If c = EscapeChar AndAlso i + 1 < data.Length AndAlso data(i + 1) = "|"c Then
                     i = ReadEscapeSequence(data, i + 2, printedLines)
                 ElseIf c = vbLf Then
-                    printedLines.AddRange(WrapLine(pendingLine.ToString()))
-                    pendingLine.Clear()
+                    If Not FlushPendingLine(printedLines) Then printedLines.Add("")
                     i += 1
                 ElseIf c = vbCr Then
                     i += 1
@@ -143,29 +142,29 @@ Namespace COPTRLib
             Select Case code.ToString()
                 Case "lF"
                     ' Feeds count lines; pending text is printed as the first of them.
-                    If pendingLine.Length > 0 Then
-                        printedLines.AddRange(WrapLine(pendingLine.ToString()))
-                        pendingLine.Clear()
-                        count -= 1
-                    End If
+                    If FlushPendingLine(printedLines) Then count -= 1
                     For n As Integer = 1 To count
                         printedLines.Add("")
                     Next
                 Case "fP", "P", "sP"
-                    If pendingLine.Length > 0 Then
-                        printedLines.AddRange(WrapLine(pendingLine.ToString()))
-                        pendingLine.Clear()
-                    End If
+                    FlushPendingLine(printedLines)
                     printedLines.Add(ChrW(12).ToString())
                 Case "B"
                     ' A bitmap prints on rows of its own.
-                    If pendingLine.Length > 0 Then
-                        printedLines.AddRange(WrapLine(pendingLine.ToString()))
-                        pendingLine.Clear()
-                    End If
+                    FlushPendingLine(printedLines)
                     printedLines.Add("[bitmap " & count.ToString(CultureInfo.InvariantCulture) & "]")
             End Select
             Return i
+        End Function
+
+        ''' <summary>
+        ''' Prints the text waiting for its LF, if any; tells whether there was some.
+        ''' </summary>
+        Private Function FlushPendingLine(ByVal printedLines As List(Of String)) As Boolean
+            If pendingLine.Length = 0 Then Return False
+            printedLines.AddRange(WrapLine(pendingLine.ToString()))
+            pendingLine.Clear()
+            Return True
         End Function
 
         ''' <summary>

@@ -40,18 +40,7 @@ Namespace POSDBSQLFront
         ''' row per field in column Field) or a table whose columns are the fields.
         ''' </summary>
         Public Function IsFieldNameExist(ByVal dtField As DataTable, ByVal fieldName As String) As Boolean
-            If dtField Is Nothing Then
-                Return False
-            End If
-            If Not dtField.Columns.Contains("Field") Then
-                Return dtField.Columns.Contains(fieldName)
-            End If
-            For Each row As DataRow In dtField.Rows
-                If String.Equals(CStr(row("Field")), fieldName, StringComparison.OrdinalIgnoreCase) Then
-                    Return True
-                End If
-            Next
-            Return False
+            Return pRoMiSeUtil.pRoMiSeUtil.HasFieldInDataTable(dtField, fieldName)
         End Function
 
         ''' <summary>Tells whether the table in the current database has the field.</summary>

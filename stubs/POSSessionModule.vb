@@ -1,7 +1,7 @@
 ' Stand-in for the POS's session module (POSSessionModule), another module of the POS.
 ' It does not rebuild the module's reprint screens: each search shows, in a small dialog
 ' (form "frmSessionList" with list view "lvwSession"), the sessions of the computer read from
-' the table SessionEnddayDetail (db/session_table.sql). Unless the staff member may view the
+' the table SessionEnddayDetail (db/schema.sql). Unless the staff member may view the
 ' current date, sessions of the current sale date and later are left out.
 Imports MySql.Data.MySqlClient
 
@@ -54,54 +54,27 @@ Namespace POSSessionModule
         End Sub
 
         Private Function ListCompleteSession(ByVal computerID As Integer) As DataTable
-            Dim sqlStatement As String = "SELECT SessionID, SessionDate, OpenSessionDateTime, CloseSessionDateTime, CloseStaffID " &
-                "FROM SessionEnddayDetail WHERE ComputerID = @computerID AND CloseSessionDateTime IS NOT NULL"
-            If Not canViewCurrentDate Then
-                sqlStatement &= " AND SessionDate < @currentDate"
-            End If
-            sqlStatement &= " ORDER BY SessionDate DESC, OpenSessionDateTime DESC, SessionID DESC"
-
-            Using sqlCommand As New MySqlCommand(sqlStatement, objCnn)
-                sqlCommand.Parameters.Add("@computerID", MySqlDbType.Int32).Value = computerID
-                sqlCommand.Parameters.Add("@currentDate", MySqlDbType.Date).Value = currentSaleDate
-                Return FillTable(sqlCommand)
-            End Using
+            Return ListSessions("CloseSessionDateTime IS NOT NULL", "SessionDate DESC, OpenSessionDateTime DESC, SessionID DESC", computerID, currentSaleDate)
         End Function
 
         Private Function ListSessionInOneDay(ByVal computerID As Integer, ByVal sessionDate As Date) As DataTable
-            Dim sqlStatement As String = "SELECT SessionID, SessionDate, OpenSessionDateTime, CloseSessionDateTime, CloseStaffID " &
-                "FROM SessionEnddayDetail WHERE ComputerID = @computerID AND SessionDate = @sessionDate"
-            If Not canViewCurrentDate Then
-                sqlStatement &= " AND SessionDate < @currentDate"
-            End If
-            sqlStatement &= " ORDER BY OpenSessionDateTime, SessionID"
-
-            Using sqlCommand As New MySqlCommand(sqlStatement, objCnn)
-                sqlCommand.Parameters.Add("@computerID", MySqlDbType.Int32).Value = computerID
-                sqlCommand.Parameters.Add("@sessionDate", MySqlDbType.Date).Value = sessionDate.Date
-                sqlCommand.Parameters.Add("@currentDate", MySqlDbType.Date).Value = currentSaleDate
-                Return FillTable(sqlCommand)
-            End Using
+            Return ListSessions("SessionDate = @sessionDate", "OpenSessionDateTime, SessionID", computerID, sessionDate)
         End Function
 
         ''' <summary>
-        ''' Runs the query on the POS connection, opening it for the query when it is closed.
+        ''' The computer's sessions that meet the condition, leaving out the current sale date and
+        ''' later unless it may be viewed.
         ''' </summary>
-        Private Function FillTable(ByVal sqlCommand As MySqlCommand) As DataTable
-            Dim openedHere As Boolean = False
-            If objCnn.State <> ConnectionState.Open Then
-                objCnn.Open()
-                openedHere = True
+        Private Function ListSessions(ByVal condition As String, ByVal orderBy As String, ByVal computerID As Integer, ByVal sessionDate As Date) As DataTable
+            Dim sqlStatement As String = "SELECT SessionID, SessionDate, OpenSessionDateTime, CloseSessionDateTime, CloseStaffID " &
+                "FROM SessionEnddayDetail WHERE ComputerID = @computerID AND " & condition
+            If Not canViewCurrentDate Then
+                sqlStatement &= " AND SessionDate < @currentDate"
             End If
-            Try
-                Dim sessionTable As New DataTable("SessionEnddayDetail")
-                Using adapter As New MySqlDataAdapter(sqlCommand)
-                    adapter.Fill(sessionTable)
-                End Using
-                Return sessionTable
-            Finally
-                If openedHere Then objCnn.Close()
-            End Try
+            Return dbUtil.List(sqlStatement & " ORDER BY " & orderBy, objCnn,
+                               New MySqlParameter("@computerID", computerID),
+                               New MySqlParameter("@sessionDate", sessionDate.Date),
+                               New MySqlParameter("@currentDate", currentSaleDate))
         End Function
     End Class
 
