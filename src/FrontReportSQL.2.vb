@@ -459,7 +459,8 @@ Partial Friend Class FrontReportSQL
                           "INNER JOIN DocumentType dt ON ot.DocType = dt.DocumentTypeID AND dt.LangID = 1 AND  " & _
                           "((ot.TransactionStatusID NOT IN (" & transStatusCond & ") AND dt.ShopID = 0 " & displayFFSSCondition & ") OR  " & _
                           "(ot.TransactionStatusID IN (" & transStatusCond & ") AND dt.ShopID = ot.ShopID AND dt.ComputerID = 0)) " & _
-                           " LEFT OUTER JOIN MoveTransactionPayDetailTemp" & posComID & " pd ON ot.TransactionID = pd.TransactionID AND ot.ComputerID = pd.ComputerID "
+                           " LEFT OUTER JOIN MoveTransactionPayDetailTemp" & posComID & " pd ON ot.TransactionID = pd.TransactionID AND ot.ComputerID = pd.ComputerID " & _
+                           " Where ot.ReceiptID <> 0 "
            DBUtil.sqlExecute(strSql, objCnn)
 
            strSql = "Insert INTO MoveTransactionDetailTemp" & posComID & _

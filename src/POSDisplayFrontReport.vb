@@ -256,7 +256,7 @@ Public Class POSDisplayFrontReport
         Dim productDeptCode As String = ""
         Dim resultText1 As String = ""
         Try
-            saleByProductList = SaleByProductModule.CreateSaleByProductReportList(clsVariable, shopID, startDate, endDate, "", "", productDeptCode, False, viewReportType, isGroupByEachStockOnly, displayOnlyAmount, resultText1)
+            saleByProductList = SaleByProductModule.CreateSaleByProductReportList(clsVariable, shopID, startDate, endDate, productGroupID, productDeptID, productDeptCode, False, viewReportType, isGroupByEachStockOnly, displayOnlyAmount, resultText1)
             SaleByProductModule.PrepareDataForPrintReportToPrint(clsVariable, shopName, branchName, startDate, endDate, saleByProductList)
             ' This must follow PrepareDataForPrintReportToPrint, because resultList is read from
             ' the print object that call fills.

@@ -90,8 +90,8 @@ Namespace POSSessionModule
 
         Public Event SessionDateChanged As EventHandler
 
-        ''' <param name="lastDate">Nothing: no date picker. Otherwise the picker starts at, and
-        ''' cannot go past, this date.</param>
+        ''' <param name="lastDate">Nothing: no date picker. Otherwise the picker starts at this date;
+        ''' a later day may be picked, and the query leaves out what may not be viewed.</param>
         Public Sub New(ByVal caption As String, ByVal lastDate As Date?)
             Name = "frmSessionList"
             Text = caption
@@ -112,7 +112,6 @@ Namespace POSSessionModule
                     .CustomFormat = "yyyy-MM-dd",
                     .Location = New Point(100, 12),
                     .Width = 140,
-                    .MaxDate = lastDate.Value,
                     .Value = lastDate.Value}
                 AddHandler dtpSessionDate.ValueChanged, Sub(sender As Object, e As EventArgs)
                                                             RaiseEvent SessionDateChanged(Me, EventArgs.Empty)

@@ -36,6 +36,12 @@ Public Class HistoryAndBillTests
             Using codes As frmOperationCodeDescription = Application.OpenForms.OfType(Of frmOperationCodeDescription)().Single()
                 Assert.Equal({"DEL|Delete order", "MT|Move table"}, TestHost.Rows(codes.lvwOperationCode))
             End Using
+
+            ' A bill with no receipt number whose doc type has a header is listed once.
+            TestHost.Exec("INSERT INTO OrderTransaction (TransactionID, ComputerID, ShopID, SaleDate, DocType, ReceiptYear, ReceiptMonth, ReceiptID, TransactionStatusID, CloseComputerID, TableID) VALUES (2, 1, 2, '2026-12-14', 8, 2026, 12, 0, 2, 1, 1)",
+                          "INSERT INTO HistoryOfChangeDetailSubmitOrder (TransactionID, ComputerID, TableID, ProductID, ProductName, OrderAmount, ChangeAmount, ProductPrice, StaffID, ChangeDateTime, ChangeComputerID, FrontFunctionID) VALUES (2, 1, 1, 8, 'Cake', 1, 1, 30, 1, '2026-12-14 11:30', 1, 1)")
+            form.xcmdCreateReport.PerformClick()
+            Assert.Single(TestHost.Rows(form.lvwReportDetail), Function(r) r.Contains("Cake"))
         End Using
     End Sub
 

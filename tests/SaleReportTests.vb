@@ -181,6 +181,16 @@ Public Class SaleReportTests
         Assert.Equal("Latte", products(False, False))
         Assert.Equal("Mocha", products(False, True))
         Assert.Equal("Latte,Mocha", products(True, False))
+        TestHost.Exec("INSERT INTO ProductGroup (ProductGroupID, ProductGroupCode, ProductGroupName, ProductLevelID) VALUES (2, 'G2', 'Food', 2)",
+                      "INSERT INTO ProductDept (ProductDeptID, ProductGroupID, ProductDeptCode, ProductDeptName) VALUES (2, 2, 'D2', 'Cake')",
+                      "INSERT INTO Products (ProductID, ProductDeptID, ProductCode, ProductName) VALUES (3, 2, 'P3', 'Brownie')",
+                      "INSERT INTO OrderDetail (TransactionID, ComputerID, OrderDetailID, ProductID, Amount, OrderStatusID) VALUES (1, 1, 2, 3, 1, 2)",
+                      "INSERT INTO OrderDiscountDetail (TransactionID, ComputerID, OrderDetailID, SalePrice, TotalPrice) VALUES (1, 1, 2, 20, 20)")
+        Dim groupList As List(Of POSTypeClass.PrintReceiptOrder_Data) = Nothing
+        Assert.True(TestHost.NewReport().SaleByProduct_CreateReportPrintList(2, Day, Day, "2", "", False, False, False, False, groupList, Nothing))
+        Dim texts = groupList.Select(Function(l) l.LeftText).ToList()
+        Assert.Contains("Brownie", texts)
+        Assert.DoesNotContain("Latte", texts)
     End Sub
 
     <Fact>
