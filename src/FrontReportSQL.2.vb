@@ -665,15 +665,25 @@ Partial Friend Class FrontReportSQL
 
        Else
 
-           strSql = "Select g.ShopID, g.FrontFunctionID, Count(*) as NumberFrontFunction From MoveTableTemp" & posComID & " g, FrontFunctionDescription ff " & _
+           strSql = ""
+           If viewMoveTable Then
+               strSql = "Select g.ShopID, g.FrontFunctionID, Count(*) as NumberFrontFunction From MoveTableTemp" & posComID & " g, FrontFunctionDescription ff " & _
                    "Where g.FrontFunctionID = ff.FrontFunctionID AND ff.DisplayInReport > 0 " & _
-                   "Group By g.ShopID, g.FrontFunctionID  UNION " & _
-                   "Select g.ShopID, g.FrontFunctionID, Count(*) as NumberFrontFunction From MoveOrderTemp" & posComID & " g, FrontFunctionDescription ff " & _
+                   "Group By g.ShopID, g.FrontFunctionID "
+           End If
+           If viewMoveOrder Then
+               If strSql <> "" Then strSql = strSql & " UNION "
+               strSql = strSql & "Select g.ShopID, g.FrontFunctionID, Count(*) as NumberFrontFunction From MoveOrderTemp" & posComID & " g, FrontFunctionDescription ff " & _
                    "Where g.FrontFunctionID = ff.FrontFunctionID AND ff.DisplayInReport > 0 " & _
-                   "Group By g.ShopID, g.FrontFunctionID  UNION " & _
-                   "Select g.ShopID, g.FrontFunctionID, Count(*) as NumberFrontFunction From DeleteOrderTemp" & posComID & " g, FrontFunctionDescription ff " & _
+                   "Group By g.ShopID, g.FrontFunctionID "
+           End If
+           If viewDeleteOrder Then
+               If strSql <> "" Then strSql = strSql & " UNION "
+               strSql = strSql & "Select g.ShopID, g.FrontFunctionID, Count(*) as NumberFrontFunction From DeleteOrderTemp" & posComID & " g, FrontFunctionDescription ff " & _
                    "Where g.FrontFunctionID = ff.FrontFunctionID AND ff.DisplayInReport > 0 " & _
-                   "Group By g.ShopID, g.FrontFunctionID Order By ShopID, FrontFunctionID "
+                   "Group By g.ShopID, g.FrontFunctionID "
+           End If
+           strSql = strSql & "Order By ShopID, FrontFunctionID "
            dtTest = DBUtil.List(strSql, objCnn)
 
            CreateAllHistoryOfOrderReport = dtTest
