@@ -30,10 +30,10 @@ Partial Class FrontReportSQL
         Return DBUtil.List(strSql, objCnn)
     End Function
     Public Function ListAllAccessComputerName(ByVal objCnn As MySqlConnection, ByVal shopID As Integer) As DataTable
-        ' Returns undeleted computers that have a ComputerAccess row. The shopID argument plays no
-        ' part in the filter.
-        Dim strsql As String = "Select c.ComputerID, c.ComputerName From ComputerName c, ComputerAccess ca " _
-                             & "Where ca.ComputerID = c.ComputerID AND c.Deleted = 0 " _
+        ' Returns undeleted computers that have a ComputerAccess row for the given shop, each
+        ' listed once.
+        Dim strsql As String = "Select Distinct c.ComputerID, c.ComputerName From ComputerName c, ComputerAccess ca " _
+                             & "Where ca.ComputerID = c.ComputerID AND ca.ProductLevelID = " & shopID & " AND c.Deleted = 0 " _
                              & "Order by c.ComputerName "
         Return DBUtil.List(strsql, objCnn)
     End Function
@@ -115,18 +115,17 @@ Partial Class FrontReportSQL
         Dim strDeptNumber As String
         Dim strDeptDescription As String
         For i As Integer = 0 To tbl.Rows.Count - 1
-            If tbl.Rows(i).Item("MaterialDeptCode") = "001C27.50" Then
+            If tbl.Rows(i).Item("MaterialDeptCode") & "" = "001C27.50" Then
                 DeptNumber = 0
             End If
-            strDeptNumber = tbl.Rows(i).Item("MaterialDeptCode")
+            strDeptNumber = tbl.Rows(i).Item("MaterialDeptCode") & ""
             ' Mid is 1-based, so a start of Len-2 keeps the last three characters, e.g. "ABC012"
-            ' gives "012". A code shorter than three characters gives a start below 1, and Mid
-            ' raises an exception for that.
-            strDeptNumber = Mid(strDeptNumber, Len(strDeptNumber) - 2)
+            ' gives "012". A code shorter than three characters is taken whole.
+            strDeptNumber = Mid(strDeptNumber, Math.Max(1, Len(strDeptNumber) - 2))
             If IsNumeric(strDeptNumber) = False Then
                 ' When the three-character tail is not numeric, the last two are tried, e.g. "X12"
                 ' gives "12".
-                strDeptNumber = Mid(strDeptNumber, Len(strDeptNumber) - 1)
+                strDeptNumber = Mid(strDeptNumber, Math.Max(1, Len(strDeptNumber) - 1))
             End If
             ' Materials whose department code has no numeric tail of two or three digits are left
             ' out of the bakery set.
