@@ -179,13 +179,13 @@ Partial Friend Class FrontReportSQL
                 groupStockField = " m.*, Sum(sr.MaterialAmount) as MaterialAmount "
                 groupStockBy2 = "Group By m.MaterialOrdering "
         End Select
-        ' On the 1st, opening stock comes only from type 10 rows. On any other day, it is every
-        ' row dated before viewSaleDate.
+        ' On the 1st, opening stock comes from type 10 rows plus any row dated before viewSaleDate.
+        ' On any other day, it is every row dated before viewSaleDate.
         If viewSaleDate.Day = 1 Then
             ' The type and date tests sit in the ON clause rather than WHERE, so materials with no
             ' matching rows still appear, with a NULL amount.
             strSQL = "Select " & groupStockField & "From StockFrontMaterial" & posComID & " m LEFT OUTER JOIN StockReportAmount" & posComID & _
-                " sr  ON m.MaterialID = sr.MaterialID AND sr.DocumentTypeID = 10 " & _
+                " sr  ON m.MaterialID = sr.MaterialID AND (sr.DocumentTypeID = 10 OR sr.MaterialDate < " & viewLastDate & ") " & _
                              groupStockBy2 & _
                              "Order By MaterialOrdering "
         Else
