@@ -274,6 +274,7 @@ Module SaleByProductModule
 
                         ' Accumulation runs whether or not the line was written, so summaries and
                         ' the money totals match in both layouts.
+                        If IsDBNull(drFilteredMainData(intOuterGroupIndex)("Amount")) Then drFilteredMainData(intOuterGroupIndex)("Amount") = 0
                         dclDeptAmount = dclDeptAmount + drFilteredMainData(intOuterGroupIndex)("Amount")
                         dclDeptTotalPrice = dclDeptTotalPrice + drFilteredMainData(intOuterGroupIndex)("TotalPrice")
                         dclDeptSalePrice = dclDeptSalePrice + drFilteredMainData(intOuterGroupIndex)("SalePrice")
@@ -513,11 +514,11 @@ Module SaleByProductModule
 
                     End If
 
+                    dclGrandGroupAmount = dclGrandGroupAmount + dclGroupAmount
+
                     ' This is the sentinel pass. The closing work is done, and no group row exists
                     ' at this index.
                     If j = dtReportProductGroupList.Rows.Count Then Exit For
-
-                    dclGrandGroupAmount = dclGrandGroupAmount + dclGroupAmount
 
                     dclGroupAmount = 0
                     dclGroupTotalPrice = 0
@@ -535,7 +536,7 @@ Module SaleByProductModule
                     ' again at 502, once it has been used.
                     intCountProductInSameGroup += drFilteredMainData.Length
 
-                    drFilteredMainData = dtOtherProduct.Select("OtherProductGroupID = " & dtReportProductGroupList.Rows(j)("ProductGroupID"))
+                    drFilteredMainData = dtOtherProduct.Select("OtherProductGroupID = " & dtReportProductGroupList.Rows(j)("ProductGroupID") & " AND StockOnlyPayTypeID = " & dtStockOnlyByPaytype.Rows(i)("StockOnlyPayTypeID"))
 
                     intCountProductInSameGroup += drFilteredMainData.Length
 
@@ -730,6 +731,7 @@ Module SaleByProductModule
 
                         dclGrandGroupAmount = dclGrandGroupAmount + dclGroupAmount
                         dclGroupAmount = 0
+                        dclDeptAmount = 0
 
                         strDisplayName = dtReportCommentGroup.Rows(intCommentIndex)("ProductGroupName")
                         strDisplayAmount = ""
@@ -1076,6 +1078,7 @@ Module SaleByProductModule
                     End If
 
                     strDisplayTotalPrice = Format(dclSubTotal, clsUtilData.StringFormat_Price)
+                    InsertSaleByProductDataIntoReportList(saleByProductList, strDisplayName, "", strDisplayTotalPrice, SaleByProductReport_Data.SaleByProductLineType.LineType_Summary)
                     strDisplayName = GetLanguageText(42, 20, "VAT")
 
                     If drFilteredMainData.Length > 0 Then
@@ -1085,6 +1088,7 @@ Module SaleByProductModule
                     End If
 
                     strDisplayTotalPrice = Format(dclSubTotal, clsUtilData.StringFormat_Price)
+                    InsertSaleByProductDataIntoReportList(saleByProductList, strDisplayName, "", strDisplayTotalPrice, SaleByProductReport_Data.SaleByProductLineType.LineType_Summary)
 
                 End If
 
@@ -1094,6 +1098,7 @@ Module SaleByProductModule
                     strDisplayName = dtStockOnlyByPaytype.Rows(i)("DisplayName") & " " & GetLanguageText(42, 26, "Summary")
                     strDisplayAmount = ""
                     strDisplayTotalPrice = Format(dclGrandGroupAmount, clsUtilData.StringFormat_Amount)
+                    InsertSaleByProductDataIntoReportList(saleByProductList, strDisplayName, strDisplayAmount, strDisplayTotalPrice, SaleByProductReport_Data.SaleByProductLineType.LineType_Summary)
                 End If
 
             End If
