@@ -82,8 +82,8 @@ Module SaleXZReportModule
         vatExempt = saleData.Rows(0).Item("TransactionExemptVAT")
         discountSales = saleData.Rows(0).Item("ReceiptDiscount")
         ' Net and gross are both derived from the VAT-able total and the receipt discount. With
-        ' VAT-able 1,120.00 and discount 20.00, net prints 1,100.00 and gross prints 1,140.00.
-        netSales = vatableSales - discountSales
+        ' VAT-able 1,120.00 and discount 20.00, net prints 1,120.00 and gross prints 1,140.00.
+        netSales = vatableSales
         grossSales = vatableSales + discountSales
         If viewReportType = XZReportType.ZReport Then
             ' Only TransactionVATAble is read from xzData, but all three columns are defaulted to
@@ -93,7 +93,7 @@ Module SaleXZReportModule
             If IsDBNull(xzData.Rows(0).Item("ReceiptDiscount")) Then xzData.Rows(0).Item("ReceiptDiscount") = 0
             ' In a Z report the OLD GRAND TOTAL is taken from the TransactionVATAble column of
             ' xzData. The NEW GRAND TOTAL below adds net sales to it, so an old total of 5,000.00
-            ' and net sales of 1,100.00 print 6,100.00.
+            ' and net sales of 1,120.00 print 6,120.00.
             totalCancelAmount = xzData.Rows(0).Item("TransactionVATAble")
         Else
             ' An X report has no previous total, so OLD GRAND TOTAL prints 0 and NEW GRAND TOTAL
@@ -105,14 +105,13 @@ Module SaleXZReportModule
         'insert To List
         If viewReportType = XZReportType.ZReport Then
             headerText = FrontUtil.POSLanguageFunction.GetLanguageText(42, 70, "COLLECTIONS")
-            ' On both collection rows the COVER column holds the four-digit year of startDate, not
-            ' a bill count.
-            leftColumnText = Format(startDate, "yyyy")
+            ' On both collection rows the COVER column holds the bill count from NoBill.
+            leftColumnText = Format(saleData.Rows(0).Item("NoBill"), FrontUtil.clsUtilData.StringFormat_Amount)
             rightColumnText = Format(netSales, FrontUtil.clsUtilData.StringFormat_Price)
             InsertSaleByProductDataIntoReportList(CreateSaleXZReportList, headerText, leftColumnText, rightColumnText, SaleByProductReport_Data.SaleByProductLineType.LineType_Data)
 
             headerText = FrontUtil.POSLanguageFunction.GetLanguageText(42, 71, "TOTAL COLLECTIONS")
-            leftColumnText = Format(startDate, "yyyy")
+            leftColumnText = Format(saleData.Rows(0).Item("NoBill"), FrontUtil.clsUtilData.StringFormat_Amount)
             rightColumnText = Format(netSales, FrontUtil.clsUtilData.StringFormat_Price)
             InsertSaleByProductDataIntoReportList(CreateSaleXZReportList, headerText, leftColumnText, rightColumnText, SaleByProductReport_Data.SaleByProductLineType.LineType_Data)
             InsertSaleByProductDataIntoReportList(CreateSaleXZReportList, "", "", "", SaleByProductReport_Data.SaleByProductLineType.LineType_BlankLine)

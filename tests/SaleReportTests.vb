@@ -132,13 +132,13 @@ Public Class SaleReportTests
         Shown(Of frmSaleStaticXZReport)(Sub() TestHost.NewReport().DisplaySaleStatic_XReadingReport(), Sub(form)
             form.xcmdViewReport.PerformClick()
             Dim rows = TestHost.Rows(form.lvwXZSale)
-            Assert.Contains("|NET SALES||104.00", rows)
+            Assert.Contains("|NET SALES||107.00", rows)
             Assert.Contains("|START CHECK NO||RA/5", rows)
             Assert.DoesNotContain(rows, Function(r) r.Contains("COLLECTIONS"))
             form.xcmdPrintSaleByProduct.PerformClick()
         End Sub)
         Assert.Contains("POS X Reading Report", TestHost.PrintedText())
-        Assert.Matches("NET SALES +104\.00", TestHost.PrintedText())
+        Assert.Matches("NET SALES +107\.00", TestHost.PrintedText())
     End Sub
 
     <Fact>
@@ -147,9 +147,9 @@ Public Class SaleReportTests
         Shown(Of frmSaleStaticXZReport)(Sub() TestHost.NewReport().DisplaySaleStatic_ZReadingReport(), Sub(form)
             form.xcmdViewReport.PerformClick()
             Dim rows = TestHost.Rows(form.lvwXZSale)
-            Assert.Contains("|COLLECTIONS|2026|104.00", rows)
+            Assert.Contains("|COLLECTIONS|1.00|107.00", rows)
             Assert.Contains("|OLD GRAND TOTAL||50.00", rows)
-            Assert.Contains("|New GRAND TOTAL||154.00", rows)
+            Assert.Contains("|New GRAND TOTAL||157.00", rows)
         End Sub)
     End Sub
 
