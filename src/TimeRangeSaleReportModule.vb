@@ -167,10 +167,10 @@ Module TimeRangeSaleReportModule
                 lngTimeRangeID = CInt(dtAvailableTimeRange.Rows(i)("TimeRangeID"))
             End If
 
-            ' Both bounds are inclusive, and rows already marked AlreadyProcess are not excluded.
-            ' A report row whose PaidTimeInMinute falls inside two windows is therefore added to
-            ' both summaries.
-            rowReportLine = dtReportTable.Select("PaidTimeInMinute >= " & dtAvailableTimeRange.Rows(i)("StartTimeInMinute") & " AND PaidTimeInMinute <= " & dtAvailableTimeRange.Rows(i)("EndTimeInMinute"))
+            ' Both bounds are inclusive, and rows already marked AlreadyProcess are excluded.
+            ' A report row whose PaidTimeInMinute falls inside two windows is therefore added only
+            ' to the first matching summary.
+            rowReportLine = dtReportTable.Select("PaidTimeInMinute >= " & dtAvailableTimeRange.Rows(i)("StartTimeInMinute") & " AND PaidTimeInMinute <= " & dtAvailableTimeRange.Rows(i)("EndTimeInMinute") & " AND AlreadyProcess = 0")
 
             For j = 0 To rowReportLine.Length - 1
 
