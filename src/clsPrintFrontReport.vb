@@ -229,6 +229,7 @@ Friend Class clsPrintFrontReport
                         ' the logo.
                         Case PrintReceiptOrder_Data.PrintLineType.PrintBitmapLogo
                     End Select
+                    If usePrintFont IsNot reportPrintFont Then usePrintFont.Dispose()
                 End With
             Next
         Catch ex As Exception
@@ -260,8 +261,8 @@ Friend Class clsPrintFrontReport
 
             _OPOSPrinter.AsyncMode = True
             ' Opens a transaction on the printer that the TransactionPrint(2, 12) call after
-            ' feed-and-cut closes. If a line throws, the catch returns False without making that
-            ' closing call.
+            ' feed-and-cut closes. If a line throws, the catch makes that closing call and returns
+            ' False.
             _OPOSPrinter.TransactionPrint(2, 11)
 
             ' The code page is set before any text so every line below is encoded with it.
@@ -309,6 +310,10 @@ Friend Class clsPrintFrontReport
             Return True
 
         Catch ex As Exception
+            Try
+                _OPOSPrinter.TransactionPrint(2, 12)
+            Catch
+            End Try
             MsgBox(ex.Message)
             Return False
         End Try
