@@ -222,9 +222,11 @@ Friend Class frmDisplayHistoryOrderReport
             dtFrontFunctionColumn = New DataTable
 
             addSummaryColumn = False
+            moveDataReportList.Clear()
+            lvwReportDetail.Items.Clear()
             ' The two empty tables created above are passed into the query and then read by
-            ' GenerateResultAllHistoryOrderDataTable. The summary path does not touch
-            ' moveDataReportList.
+            ' GenerateResultAllHistoryOrderDataTable. The detail rows are cleared first, so
+            ' printing has no earlier detail report left to print.
             dtAllHistoryOrderReport = clsVariable.clsReportSQL.CreateAllHistoryOfOrderReport(clsVariable.reportConn, reportShopID, reportDateStart, reportDateEnd, clsUtilData.POSMainProperty("FrontSystemType"), clsUtilData.POSComputerID, viewMoveTableReport, viewMoveOrderReport, viewDeleteOrderReport, clsUtilData.dtHistoryOfChangeDetailField, clsUtilData.dtHistoryOfMoveOrderDetailField, clsUtilData.dtHistoryOfMoveTableField, POSLanguageFunction.POSLangID, True, addSummaryColumn, _
                                                                     displayOnNoCostSummaryColumn, dtHistoryOrderData, dtFrontFunctionColumn)
 
