@@ -206,7 +206,7 @@ Partial Friend Class frmDisplayOrderDetail
                                         Dim intRatio As Decimal = drwOrderDetailRow(drwCount).Item("Amount") / dtDisplayOrderDetail.Rows(i).Item("Amount")
                                         dtDisplayOrderDetail.Rows(i).Item("Price") += drwOrderDetailRow(drwCount).Item("Price") * intRatio
                                         dtDisplayOrderDetail.Rows(i).Item("RetailPrice") += drwOrderDetailRow(drwCount).Item("RetailPrice") * intRatio
-                                        dtDisplayOrderDetail.Rows(i).Item("TotalPrice") += drwOrderDetailRow(drwCount).Item("TotalPrice") * intRatio
+                                        dtDisplayOrderDetail.Rows(i).Item("TotalPrice") += drwOrderDetailRow(drwCount).Item("TotalPrice")
                                     End If
                                 Case Else
                                     dtDisplayOrderDetail.Rows(i).Item("IsSubLink") = 0
