@@ -50,10 +50,11 @@ Partial Friend Class frmDisplayOrderDetail
         Loop
         lvwShowBillDetail.Items.Clear()
 
-        ' No rows clears the total box and stops early, so every later dt.Rows(0) read has a row
-        ' to read from.
+        ' No rows clears the total box and the payment list and stops early, so every later
+        ' dt.Rows(0) read has a row to read from.
         If dt.Rows.Count = 0 Then
             txtBillTotalPrice.Text = ""
+            lvwShowPayDetail.Items.Clear()
             Exit Sub
         End If
 
@@ -135,8 +136,9 @@ Partial Friend Class frmDisplayOrderDetail
             InsertOrderDetailIntoBillDetailListview(ServiceCharge, "", "", Format(vat, StringFormat_Price), -1, Color.Black)
         End If
 
-        ' The VAT line is shown only when TransactionExcludeVAT is above zero.
-        If dt.Rows(0).Item("TransactionExcludeVAT") > 0 Then
+        ' The VAT line is shown when TransactionExcludeVAT is above zero, or when display type 2
+        ' moves a service charge VAT above zero onto it.
+        If dt.Rows(0).Item("TransactionExcludeVAT") > 0 OrElse (POSShopProperty("PrintVATInReceipt") = 1 AndAlso POSShopProperty("DisplayReceiptVATableType") = 2 AndAlso dt.Rows(0).Item("ServiceChargeVAT") > 0) Then
             If POSShopProperty("PrintVATInReceipt") = 1 Then
                 If POSShopProperty("DisplayReceiptVATableType") = 2 Then
                     ServiceCharge = GetLanguageText(36, 79, "VAT")
