@@ -148,7 +148,6 @@ Partial Friend Class frmDisplayOrderDetail
 
         clsAdjustFormAndControl.AdjustForm.AdjustColumnInListviewByScreenResolution(Me.lvwOrderHistory)
         clsAdjustFormAndControl.AdjustForm.AdjustColumnInListviewByScreenResolution(Me.lvwPrintTransactionHistory)
-        clsAdjustFormAndControl.AdjustForm.AdjustColumnInListviewByScreenResolution(Me.lvwDisplayOrderDetail)
         clsAdjustFormAndControl.AdjustForm.AdjustColumnInListviewByScreenResolution(Me.lvwViewSummaryOrder)
 
         ' The layout calls above run while these fields still hold their defaults (0 and Nothing).
