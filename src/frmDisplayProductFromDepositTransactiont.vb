@@ -91,6 +91,9 @@ Partial Friend Class frmDisplayProductFromDepositTransactiont
     End Sub
 
     Private Sub xcmdViewReport_ButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles xcmdViewReport.Click
+        If Me.cboShopName.SelectedIndex < 0 Then
+            Exit Sub
+        End If
         reportShopIndex = Me.cboShopName.SelectedIndex
         ' The combo index works as a row index because the combo is filled from dtShopName rows in
         ' the same order.
