@@ -79,20 +79,20 @@ Friend Class frmDisplayStockByEachDocumentType
                 groupSummaryStock = SummaryStockReport_Data.GroupSummaryStockBy.Material
         End Select
 
-        ' The mapping is 0=group, 1=department, 2=material. The display loop tests the same
-        ' values, so keep both in step.
-        selGroupStockType = groupStockType(cboStockGroupBy.SelectedIndex)
-
         'Check date
-        reportViewDate = dtpStartDate.Value
         If clsVariable.CanViewCurrentDate = False Then
             ' Unless CanViewCurrentDate is set, only days before the current sale date are
             ' allowed. The method exits before the list is rebuilt.
-            If reportViewDate >= POSCurrentDate Then
+            If dtpStartDate.Value >= POSCurrentDate Then
                 MessageDialog(GetLanguageText(43, 14, "ไม่อนุญาตให้เลือกดูรายงานของวันที่มากกว่าหรือเท่ากับวันที่ขายปัจจุบันได้"), GetLanguageText(43, 13, "Invalid Data"), MessageBoxIcon.Warning)
                 Exit Sub
             End If
         End If
+        reportViewDate = dtpStartDate.Value
+
+        ' The mapping is 0=group, 1=department, 2=material. The display loop tests the same
+        ' values, so keep both in step.
+        selGroupStockType = groupStockType(cboStockGroupBy.SelectedIndex)
 
         'Check Shop
         reportShopID = Me.reportShopID(cboProductLevel.SelectedIndex)
