@@ -93,6 +93,7 @@ Friend Class frmListPaymentNote
     Private Sub xcmdViewReport_ButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles xcmdViewReport.Click
 
         ' Shop, branch and dates are kept in fields here because printing reuses them later.
+        If cboShopName.SelectedIndex < 0 Then Exit Sub
         reportShopIndex = cboShopName.SelectedIndex
         reportShopName = CStr(dtShopName.Rows(reportShopIndex).Item("ProductLevelName"))
         ' AccountingCode may be DBNull, and the branch name then becomes "".
