@@ -102,6 +102,7 @@ Friend Class frmSaleByProductReport
 
         'Set ReportShopName
         reportShopIndex = Me.cboShopName.SelectedIndex
+        If reportShopIndex < 0 Then Exit Sub
         ' The combo items were added in the same order as the dtShopName rows, so the selected
         ' index is also the row index. The same row supplies the name, the branch code and the
         ' ProductLevelID.
