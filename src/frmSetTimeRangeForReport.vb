@@ -108,7 +108,7 @@ Friend Class frmSetTimeRangeForReport
                         'ถ้าชั่วโมงเริ่มต้นเท่ากัน
                     ElseIf tempStartDateTime.Hour = checkStartDateTime.Hour Then
                         'ถ้าเวลาเริ่มต้นมากกว่า(ภายหลัง)
-                        If tempStartDateTime.Minute > checkStartDateTime.Minute Then
+                        If tempStartDateTime.Minute > checkStartDateTime.Minute And Not (checkEndDateTime.Hour = tempStartDateTime.Hour And checkEndDateTime.Minute <= tempStartDateTime.Minute) Then
                             errorOverlap = True
                             'ถ้าเวลาเท่ากัน
                         ElseIf tempStartDateTime.Minute = checkStartDateTime.Minute And j = 0 Then
@@ -152,12 +152,34 @@ Friend Class frmSetTimeRangeForReport
                         Return False
                     End If
                 Next
+
+                ' The existing start lying inside the new range means the new range covers it.
+                If IsTimeInRange(checkStartDateTime, startDateTime, endDateTime) Then
+                    MessageDialog(GetLanguageText(42, 53, "ไม่สามารถเพิ่มได้เนื่องจากเวลาที่เลือก ซ้อนทับกับช่วงเวลาที่มีอยู่แล้ว"), GetLanguageText(42, 51, "Invalid Data"), MessageBoxIcon.Exclamation)
+                    Return False
+                End If
             End If
         Next
 
         Return True
     End Function
 
+
+    ''' <summary>
+    ''' True when the hour and minute of t fall in [rangeStart, rangeEnd), running past midnight
+    ''' when the start is later than the end.
+    ''' </summary>
+    Private Function IsTimeInRange(ByVal t As DateTime, ByVal rangeStart As DateTime, ByVal rangeEnd As DateTime) As Boolean
+        Dim tm, sm, em As Integer
+        tm = t.Hour * 60 + t.Minute
+        sm = rangeStart.Hour * 60 + rangeStart.Minute
+        em = rangeEnd.Hour * 60 + rangeEnd.Minute
+        If sm < em Then
+            Return tm >= sm And tm < em
+        Else
+            Return tm >= sm Or tm < em
+        End If
+    End Function
 
     ''' <summary>
     ''' Formats as two-digit hour, " : ", two-digit minute, e.g. 9:05 gives "09 : 05".
@@ -450,9 +472,13 @@ Friend Class frmSetTimeRangeForReport
         ' The database row is matched by its start and end times, read from the selected list row
         ' before it is removed.
         clsVariable.clsOrderDetailSQL.DeleteTimeRangeSettingForReport(clsVariable.reportConn, 1, sDate1, sDate2)
+        If editTimeRangeIndex <> -1 Then
+            lvwDisplayTimeTable.Items(editTimeRangeIndex).ForeColor = Color.Black
+        End If
         lvwDisplayTimeTable.SelectedItems(0).Remove()
         ' Row indexes shift after removal, so any edit in progress is dropped.
         editTimeRangeIndex = -1
+        SetEnableTimeRangeControl(False)
     End Sub
 
 End Class
