@@ -106,6 +106,7 @@ Friend Class frmTimeRangeSaleReport
     Private Sub xcmdViewReport_ButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles xcmdViewReport.Click
 
         ' get data from shop name combo 
+        If cboShopName.SelectedIndex < 0 Then Exit Sub
         reportShopIndex = cboShopName.SelectedIndex
         ' Uses the combo index directly as the dtShopName row index, which relies on the combo and
         ' the table keeping the same order.
