@@ -672,7 +672,7 @@ Friend Class DisplayOrderSQL
                   " ot2.TransactionStatusID as ToTransactionStatusID, ot2.SaleDate as ToSaleDate, ff.FrontFunctionCode, " & _
                   " mt.HistoryNote From MoveOrderTemp", posComID, " mt, MoveTransactionDetailTemp", posComID, " ot1, " & _
                   " TableNo t1, TableNo t2, MoveTransactionDetailTemp", posComID, " ot2, FrontFunctionDescription ff Where mt.TransactionID = ot1.TransactionID AND mt.ComputerID = ot1.ComputerID AND " & _
-                  " t1.TableID = mt.TableID AND t2.TableID = mt.ToTableID AND mt.TableID <> 0 AND mt.TableID <> 0 AND " & _
+                  " t1.TableID = mt.TableID AND t2.TableID = mt.ToTableID AND mt.TableID <> 0 AND mt.ToTableID <> 0 AND " & _
                   " mt.ToTransactionID = ot2.TransactionID AND mt.ToComputerID = ot2.ComputerID AND " & _
                   " ff.FrontFunctionID = mt.FrontFunctionID " & _
                   " UNION " & _
@@ -687,7 +687,7 @@ Friend Class DisplayOrderSQL
                   " ot2.TransactionStatusID as ToTransactionStatusID, ot2.SaleDate as ToSaleDate, ff.FrontFunctionCode, " & _
                   " mt.HistoryNote From MoveOrderTemp", posComID, " mt, MoveTransactionDetailTemp", posComID, " ot1, " & _
                   " MoveTransactionDetailTemp", posComID, " ot2, FrontFunctionDescription ff Where mt.TransactionID = ot1.TransactionID AND mt.ComputerID = ot1.ComputerID AND " & _
-                  " mt.TableID = 0 AND mt.TableID = 0 AND " & _
+                  " (mt.TableID = 0 OR mt.ToTableID = 0) AND " & _
                   "mt.ToTransactionID = ot2.TransactionID AND " & _
                   " mt.ToComputerID = ot2.ComputerID AND " & _
                   "ff.FrontFunctionID = mt.FrontFunctionID "

@@ -540,7 +540,7 @@ Partial Friend Class FrontReportSQL
                                           " ot2.ReceiptID as ToReceiptID, ot2.DocumentTypeHeader as ToDocumentTypeHeader, " & _
                                           " ot2.TransactionStatusID as ToTransactionStatusID, ot2.SaleDate as ToSaleDate, mt.HistoryNote, ot1.PayTypeName, ot2.PayTypeName From MoveOrderTemp" & posComID & " mt, MoveTransactionDetailTemp" & posComID & " ot1, " & _
                                           " TableNo t1, TableNo t2, MoveTransactionDetailTemp" & posComID & " ot2 Where mt.TransactionID = ot1.TransactionID AND mt.ComputerID = ot1.ComputerID AND " & _
-                                          " t1.TableID = mt.TableID AND t2.TableID = mt.ToTableID AND mt.TableID <> 0 AND mt.TableID <> 0 AND " & _
+                                          " t1.TableID = mt.TableID AND t2.TableID = mt.ToTableID AND mt.TableID <> 0 AND mt.ToTableID <> 0 AND " & _
                                           " mt.ToTransactionID = ot2.TransactionID AND mt.ToComputerID = ot2.ComputerID Group By " & _
                                           " mt.TransactionID, mt.ComputerID, t1.TableName, mt.ToTransactionID, mt.ToComputerID, " & _
                                           " mt.MoveStaffCode, mt.MoveStaffFirstName, mt.MoveStaffLastName, mt.MoveDateTime, mt.FrontFunctionID, " & _
@@ -571,7 +571,7 @@ Partial Friend Class FrontReportSQL
                                           " ot2.ReceiptID as ToReceiptID, ot2.DocumentTypeHeader as ToDocumentTypeHeader, " & _
                                           " ot2.TransactionStatusID as ToTransactionStatusID, ot2.SaleDate as ToSaleDate, mt.HistoryNote, ot1.PayTypeName, ot2.PayTypeName From MoveOrderTemp" & posComID & " mt, MoveTransactionDetailTemp" & posComID & " ot1, " & _
                                           " MoveTransactionDetailTemp" & posComID & " ot2 Where mt.TransactionID = ot1.TransactionID AND mt.ComputerID = ot1.ComputerID AND " & _
-                                          " mt.TableID = 0 AND mt.TableID = 0 AND " & _
+                                          " (mt.TableID = 0 OR mt.ToTableID = 0) AND " & _
                                           " mt.ToTransactionID = ot2.TransactionID AND mt.ToComputerID = ot2.ComputerID Order By mt.MoveDateTime, mt.HistoryID "
                DBUtil.sqlExecute(strSql, objCnn)
 

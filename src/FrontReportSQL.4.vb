@@ -304,7 +304,7 @@ Partial Friend Class FrontReportSQL
                 " mt.HistoryNote From MoveOrderTemp" & posComID & " mt, MoveTransactionDetailTemp" & posComID & " ot1, " &
                 " TableNo t1, TableNo t2, MoveTransactionDetailTemp" & posComID & " ot2, FrontFunctionDescription ff " &
                 "Where mt.TransactionID = ot1.TransactionID AND mt.ComputerID = ot1.ComputerID AND " &
-                " t1.TableID = mt.TableID AND t2.TableID = mt.ToTableID AND mt.TableID <> 0 AND mt.TableID <> 0 AND " &
+                " t1.TableID = mt.TableID AND t2.TableID = mt.ToTableID AND mt.TableID <> 0 AND mt.ToTableID <> 0 AND " &
                 " mt.ToTransactionID = ot2.TransactionID AND mt.ToComputerID = ot2.ComputerID AND " &
                 " ff.FrontFunctionID = mt.FrontFunctionID "
         DBUtil.sqlExecute(strSql, objCnn)
@@ -329,7 +329,7 @@ Partial Friend Class FrontReportSQL
                 " mt.HistoryNote From MoveOrderTemp" & posComID & " mt, MoveTransactionDetailTemp" & posComID & " ot1, " &
                 " MoveTransactionDetailTemp" & posComID & " ot2, FrontFunctionDescription ff " &
                 "Where mt.TransactionID = ot1.TransactionID AND mt.ComputerID = ot1.ComputerID AND " &
-                " mt.TableID = 0 AND mt.TableID = 0 AND mt.ToTransactionID = ot2.TransactionID AND " &
+                " (mt.TableID = 0 OR mt.ToTableID = 0) AND mt.ToTransactionID = ot2.TransactionID AND " &
                 " mt.ToComputerID = ot2.ComputerID AND ff.FrontFunctionID = mt.FrontFunctionID "
         DBUtil.sqlExecute(strSql, objCnn)
 
