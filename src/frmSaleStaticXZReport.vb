@@ -84,6 +84,7 @@ Friend Class frmSaleStaticXZReport
         LoadComputerNameInCombo(dtShopName.Rows(cboShopName.SelectedIndex)("ProductLevelID"))
     End Sub
     Private Sub xcmdViewReport_ButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles xcmdViewReport.Click
+        If cboShopName.SelectedIndex < 0 Then Exit Sub
         reportShopIndex = cboShopName.SelectedIndex
         reportShopName = dtShopName.Rows(reportShopIndex)("ProductLevelName")
 
