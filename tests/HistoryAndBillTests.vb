@@ -42,6 +42,20 @@ Public Class HistoryAndBillTests
                           "INSERT INTO HistoryOfChangeDetailSubmitOrder (TransactionID, ComputerID, TableID, ProductID, ProductName, OrderAmount, ChangeAmount, ProductPrice, StaffID, ChangeDateTime, ChangeComputerID, FrontFunctionID) VALUES (2, 1, 1, 8, 'Cake', 1, 1, 30, 1, '2026-12-14 11:30', 1, 1)")
             form.xcmdCreateReport.PerformClick()
             Assert.Single(TestHost.Rows(form.lvwReportDetail), Function(r) r.Contains("Cake"))
+
+            ' An order moved from table T1 to bill RA/6, which has no table, is listed.
+            TestHost.Exec("INSERT INTO OrderTransaction (TransactionID, ComputerID, ShopID, SaleDate, DocType, ReceiptYear, ReceiptMonth, ReceiptID, TransactionStatusID, CloseComputerID, TableID) VALUES (3, 1, 2, '2026-12-14', 8, 2026, 12, 6, 2, 1, 0)",
+                          "INSERT INTO FrontFunctionDescription VALUES (10, 'MO', 'Move order', NULL, 1)",
+                          "INSERT INTO HistoryOfMoveOrderDetail (TransactionID, ComputerID, OrderDetailID, TableID, ProductID, OtherProductName, OrderAmount, ToTransactionID, ToComputerID, ToTableID, MoveAmount, MoveStaffID, MoveDateTime, FrontFunctionID) VALUES (1, 1, 1, 1, 0, 'Tea', 2, 3, 1, 0, 1, 1, '2026-12-14 12:00', 10)")
+            form.xcmdCreateReport.PerformClick()
+            Assert.Single(TestHost.Rows(form.lvwReportDetail), Function(r) r.Contains("Tea") AndAlso r.Contains("#RA/6"))
+
+            ' A summary of deletes alone counts them and leaves no detail report to print.
+            form.chkSummaryData.Checked = True
+            form.cboViewReportType.SelectedIndex = 3
+            form.xcmdCreateReport.PerformClick()
+            Assert.Equal({"|SH1:Shop One|2.00", "|Summary|2.00"}, TestHost.Rows(form.lvwSummaryReportDetail))
+            Assert.False(form.xcmdPrintReport.Enabled)
         End Using
     End Sub
 
