@@ -51,7 +51,7 @@ Public Class StockAndSessionTests
     <Fact>
     Public Sub SummaryStockByDocumentTypeShowsAndPrints()
         TestHost.Reset(Stock)
-        Dim rows As List(Of String) = Nothing
+        Dim rows As List(Of String) = Nothing, firstOfMonth As List(Of String) = Nothing
         TestHost.WithDialog(Sub() TestHost.NewReport().DisplayFrontSummaryStockByDocumentTypeReport(),
                             Sub(shown)
                                 Dim form = DirectCast(shown, POSFrontReport.frmDisplayStockByEachDocumentType)
@@ -59,8 +59,13 @@ Public Class StockAndSessionTests
                                 form.xcmdCreateStockReport.PerformClick()
                                 rows = TestHost.Rows(form.lvwReportDetail)
                                 form.xcmdPrintReport.PerformClick()
+                                ' With no opening document on the 1st, the balance carries last month's movements.
+                                form.dtpStartDate.Value = New Date(2027, 1, 1)
+                                form.xcmdCreateStockReport.PerformClick()
+                                firstOfMonth = TestHost.Rows(form.lvwReportDetail)
                             End Sub)
         Assert.Equal({"|Wheat||", "|Beginning|8.00|Unit", "|Receive|0.00|Unit", "|Sale|-3.00|Unit", "|Current Balance|5.00|Unit"}, rows.Skip(2))
+        Assert.Equal({"|Wheat||", "|Beginning|5.00|Unit", "|Receive|0.00|Unit", "|Sale|0.00|Unit", "|Current Balance|5.00|Unit"}, firstOfMonth.Skip(2))
         Assert.Contains("Summary Stock By DocumentGroup Report", TestHost.PrintedText())
         Assert.Equal(":Dry/:Flour/Wheat/" & Block("8.00", "-3.00", "5.00"), PrintedBody())
     End Sub
