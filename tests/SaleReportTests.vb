@@ -84,6 +84,13 @@ Public Class SaleReportTests
             Assert.Equal({"|1. 10:00 - 12:00||", "|Net Sale Total||90.00", "|Average Per Customer|2.00|45.00", "|Average Per Bill|1.00|90.00"},
                          TestHost.Rows(form.lvwTimeRangeSaleReport).Take(4))
             form.xcmdPrintSaleByProduct.PerformClick()
+            ' A bill paid at 12:00, where two ranges meet, is counted once.
+            TestHost.Exec("INSERT INTO TimeRangeSettingForReport (ReportID, StartTime, EndTime) VALUES (1, '2026-01-01 12:00', '2026-01-01 14:00')",
+                          "UPDATE OrderTransaction SET PaidTime = '2026-12-15 12:00' WHERE TransactionID = 1")
+            form.xcmdViewReport.PerformClick()
+            Dim rows = TestHost.Rows(form.lvwTimeRangeSaleReport)
+            Assert.Equal({"|2. 12:00 - 14:00||", "|Net Sale Total||0.00"}, rows.Skip(5).Take(2))
+            Assert.Equal({"|Total||", "|Net Sale Total||90.00"}, rows.Skip(11).Take(2))
         End Sub)
         Assert.Contains("1. 10:00 - 12:00", TestHost.PrintedText())
         Assert.Matches("Net Sale Total +90\.00", TestHost.PrintedText())
