@@ -27,11 +27,13 @@ Public Class SaleReportTests
     <Fact>
     Public Sub SaleByProductFormViewsAndPrints()
         TestHost.Reset(Sale)
+        TestHost.Exec("UPDATE OrderTransaction SET TransactionVATAble = 90, TransactionVAT = 5.89 WHERE TransactionID = 1")
         Shown(Of frmSaleByProductReport)(Sub() TestHost.NewReport().DisplaySaleByProductReport(), Sub(form)
             form.xcmdViewReport.PerformClick()
             Dim rows = TestHost.Rows(form.lvwSaleByProduct)
             Assert.Contains("|Latte|2.00|100.00", rows)
             Assert.Contains("|Grand Total||90.00", rows)
+            Assert.Equal({"|Grand Total||90.00", "|Sale Before VAT||84.11", "|VAT||5.89"}, rows.SkipWhile(Function(r) Not r.StartsWith("|Grand Total")))
             form.xcmdPrintSaleByProduct.PerformClick()
         End Sub)
         Assert.Matches("Latte +2\.00 +100\.00", TestHost.PrintedText())
@@ -54,6 +56,11 @@ Public Class SaleReportTests
             Assert.Contains("|Chai||4.00", rows)
             Assert.DoesNotContain(rows, Function(r) r.Contains("Latte"))
             form.xcmdPrintSaleByProduct.PerformClick()
+            ' The stock-only view of the Cash pay type ends with its amount summary.
+            form.cboProductGroup.SelectedIndex = 0
+            form.cboDisplayReportType.SelectedIndex = 1
+            form.xcmdViewReport.PerformClick()
+            Assert.Equal("|Cash Summary||3.00", TestHost.Rows(form.lvwSaleByProduct).Last())
         End Sub)
         Assert.Matches("Chai +4\.00", TestHost.PrintedText())
     End Sub
