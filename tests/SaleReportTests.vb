@@ -217,6 +217,17 @@ Public Class SaleReportTests
         Assert.DoesNotContain("90.00", text)
     End Sub
 
+    <Fact>
+    Public Sub ViewWithNoShopToChooseDoesNothing()
+        TestHost.Reset("DELETE FROM ComputerAccess")
+        Dim report = TestHost.NewReport()
+        For Each display As Action In {New Action(AddressOf report.DisplaySaleByProductReport), AddressOf report.DisplaySaleReportByTimeRange,
+                                       AddressOf report.DisplaySaleStatic_XReadingReport, AddressOf report.DisplayListPaymentNoteReport,
+                                       AddressOf report.DisplayProductFromDepositTransaction}
+            TestHost.WithDialog(display, Sub(form) DirectCast(form.Controls.Find("xcmdViewReport", True).Single(), Button).PerformClick())
+        Next
+    End Sub
+
     Private Shared Sub Shown(Of T As Form)(ByVal showDialog As Action, ByVal onShown As Action(Of T))
         TestHost.WithDialog(showDialog, Sub(f) onShown(DirectCast(f, T)))
     End Sub
