@@ -130,12 +130,12 @@ Public Class SaleReportTests
         form.Show()
         form.xcmdAddTimeTable.PerformClick()
         Dim rejected As New List(Of String)
-        For Each hours In {({11, 13}), ({9, 11}), ({14, 14})}
+        For Each hours In {({11, 13}), ({9, 11}), ({9, 13}), ({14, 14})}
             TestHost.WithDialog(Sub() SaveRange(form, hours(0), 0, hours(1)), Sub(message) rejected.Add(message.Text))
         Next
         SaveRange(form, 12, 0, 14)
         form.Dispose()
-        Assert.Equal({"Invalid Data", "Invalid Data", "Invalid Data"}, rejected)
+        Assert.Equal({"Invalid Data", "Invalid Data", "Invalid Data", "Invalid Data"}, rejected)
         Assert.Equal({"10:00-12:00", "12:00-14:00"}, SavedRanges())
     End Sub
 
