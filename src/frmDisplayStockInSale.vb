@@ -78,7 +78,7 @@ Friend Class frmDisplayStockInSale
         Dim i As Integer
         Dim viewMaterialTypeIndex As Integer
 
-        Dim afterBalanceString As String
+        Dim previousBalanceString As String
         Dim saleNumberString As String
         Dim currentNumberString As String
 
@@ -118,18 +118,18 @@ Friend Class frmDisplayStockInSale
                     saleMaterialAmount = 0
                 End If
 
-                ' The remaining amount is current minus sold, for example 12.5 - 4 = 8.5. Equal
-                ' values give 0.
+                ' The balance before the sale is current minus sold. Sales are negative, so 5 - (-3)
+                ' gives 8. Equal values give 0.
                 If currentInventoryAmount = saleMaterialAmount Then
                     currentInventoryAmount = 0
                 Else
                     currentInventoryAmount = currentInventoryAmount - saleMaterialAmount
                 End If
 
-                afterBalanceString = Format(currentInventoryAmount, FrontUtil.clsUtilData.StringFormat_Amount)
+                previousBalanceString = Format(currentInventoryAmount, FrontUtil.clsUtilData.StringFormat_Amount)
 
             Else
-                afterBalanceString = ""
+                previousBalanceString = ""
                 currentNumberString = ""
 
                 If IsDBNull(stockReportData.Rows(i).Item("SaleAmount")) = False Then
@@ -141,7 +141,7 @@ Friend Class frmDisplayStockInSale
 
             ' The group, department and material columns are cast with CInt and CStr, so a null in
             ' any of them throws here.
-            InsertFrontSaleStockIntoReportList(CInt(stockReportData.Rows(i).Item("MaterialGroupID")), CStr(stockReportData.Rows(i).Item("MaterialGroupCode")), CStr(stockReportData.Rows(i).Item("MaterialGroupName")), CInt(stockReportData.Rows(i).Item("MaterialDeptID")), CStr(stockReportData.Rows(i).Item("MaterialDeptCode")), CStr(stockReportData.Rows(i).Item("MaterialDeptName")), CInt(stockReportData.Rows(i).Item("MaterialID")), CStr(stockReportData.Rows(i).Item("MaterialCode")), CStr(stockReportData.Rows(i).Item("MaterialName")), afterBalanceString, saleNumberString, currentNumberString, chkDisplayAllMaterial.Checked)
+            InsertFrontSaleStockIntoReportList(CInt(stockReportData.Rows(i).Item("MaterialGroupID")), CStr(stockReportData.Rows(i).Item("MaterialGroupCode")), CStr(stockReportData.Rows(i).Item("MaterialGroupName")), CInt(stockReportData.Rows(i).Item("MaterialDeptID")), CStr(stockReportData.Rows(i).Item("MaterialDeptCode")), CStr(stockReportData.Rows(i).Item("MaterialDeptName")), CInt(stockReportData.Rows(i).Item("MaterialID")), CStr(stockReportData.Rows(i).Item("MaterialCode")), CStr(stockReportData.Rows(i).Item("MaterialName")), previousBalanceString, saleNumberString, currentNumberString, chkDisplayAllMaterial.Checked)
         Next
 
         DisplaySaleStockReportListInListview()

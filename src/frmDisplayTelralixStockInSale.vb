@@ -40,9 +40,9 @@ Partial Friend Class frmDisplayTelralixStockInSale
         Dim materialDepartmentCode As String
         Dim materialDepartmentName As String
         Dim isAddMaterialGroup As Boolean
-        Dim previousBalance As String
-        Dim afterBalance As String
+        Dim afterBalanceText As String
         Dim saleAmountText As String
+        Dim previousBalanceText As String
         Dim displayMaterialDeptCode As String = ""
         Dim displayMaterialDeptName As String = ""
 
@@ -120,23 +120,21 @@ Partial Friend Class frmDisplayTelralixStockInSale
                 ' This flushes the total of the department that just ended, before the
                 ' accumulators are reset below for row i's department.
                 If (isAddMaterialDepartment = True) Then
-                    previousBalance = Format(currentMaterialAmount, clsUtilData.StringFormat_Amount)
-                    afterBalance = Format(saleAmount, clsUtilData.StringFormat_Amount)
+                    afterBalanceText = Format(currentMaterialAmount, clsUtilData.StringFormat_Amount)
+                    saleAmountText = Format(saleAmount, clsUtilData.StringFormat_Amount)
                     If (currentMaterialAmount = saleAmount) Then
                         currentMaterialAmount = 0
                     Else
                         currentMaterialAmount = currentMaterialAmount - saleAmount
                     End If
-                    saleAmountText = Format(currentMaterialAmount, clsUtilData.StringFormat_Amount)
+                    previousBalanceText = Format(currentMaterialAmount, clsUtilData.StringFormat_Amount)
 
-                    ' The arguments land in crossed slots. saleAmountText (current minus sale)
-                    ' fills previousBalance, afterBalance (the sale quantity) fills saleAmount,
-                    ' and previousBalance (the summed current amount) fills afterBalance. For
+                    ' The balance before the sale is the summed current amount minus the sale. For
                     ' example, a current amount of 10 and a sale of 3 are stored as
                     ' PreviousBalance 7, SaleAmount 3 and AfterBalance 10. The group fields come
                     ' from row i, but the department fields are the cached ones of the department
                     ' that just ended.
-                    InsertFrontSaleStockIntoReportList(dtbData.Rows(i)("MaterialGroupID"), dtbData.Rows(i)("MaterialGroupCode"), dtbData.Rows(i)("MaterialGroupName"), dtbData.Rows(i)("MaterialGroupType"), oldMaterialDeptID, displayMaterialDeptCode, displayMaterialDeptName, 1, "", "", saleAmountText, afterBalance, previousBalance, chkDisplayAllMaterial.Checked)
+                    InsertFrontSaleStockIntoReportList(dtbData.Rows(i)("MaterialGroupID"), dtbData.Rows(i)("MaterialGroupCode"), dtbData.Rows(i)("MaterialGroupName"), dtbData.Rows(i)("MaterialGroupType"), oldMaterialDeptID, displayMaterialDeptCode, displayMaterialDeptName, 1, "", "", previousBalanceText, saleAmountText, afterBalanceText, chkDisplayAllMaterial.Checked)
                 End If
                 ' The accumulators restart at 0 for each new department. oldMaterialDeptID is only
                 ' updated by type 1 rows.
@@ -160,15 +158,15 @@ Partial Friend Class frmDisplayTelralixStockInSale
                     ' to 0 above, so this never fires.
                     If ((dtbData.Rows(i - 1)("MaterialGroupType") = 1) And (dtbData.Rows(i)("MaterialGroupType") <> 1)) Then
 
-                        previousBalance = Format(currentMaterialAmount, clsUtilData.StringFormat_Amount)
-                        afterBalance = Format(saleAmount, clsUtilData.StringFormat_Amount)
+                        afterBalanceText = Format(currentMaterialAmount, clsUtilData.StringFormat_Amount)
+                        saleAmountText = Format(saleAmount, clsUtilData.StringFormat_Amount)
                         If (currentMaterialAmount = saleAmount) Then
                             currentMaterialAmount = 0
                         Else
                             currentMaterialAmount = currentMaterialAmount - saleAmount
                         End If
-                        saleAmountText = Format(currentMaterialAmount, clsUtilData.StringFormat_Amount)
-                        InsertFrontSaleStockIntoReportList(dtbData.Rows(i - 1)("MaterialGroupID"), dtbData.Rows(i - 1)("MaterialGroupCode"), dtbData.Rows(i - 1)("MaterialGroupName"), dtbData.Rows(i - 1)("MaterialGroupType"), oldMaterialDeptID, displayMaterialDeptCode, displayMaterialDeptName, 1, "", "", saleAmountText, afterBalance, previousBalance, chkDisplayAllMaterial.Checked)
+                        previousBalanceText = Format(currentMaterialAmount, clsUtilData.StringFormat_Amount)
+                        InsertFrontSaleStockIntoReportList(dtbData.Rows(i - 1)("MaterialGroupID"), dtbData.Rows(i - 1)("MaterialGroupCode"), dtbData.Rows(i - 1)("MaterialGroupName"), dtbData.Rows(i - 1)("MaterialGroupType"), oldMaterialDeptID, displayMaterialDeptCode, displayMaterialDeptName, 1, "", "", previousBalanceText, saleAmountText, afterBalanceText, chkDisplayAllMaterial.Checked)
                     End If
                 End If
                 ' This uses the same crossed mapping as the totals: the current amount ends in
@@ -176,13 +174,13 @@ Partial Friend Class frmDisplayTelralixStockInSale
                 ' PreviousBalance. A null current amount blanks every column except the sale
                 ' quantity.
                 If Not IsDBNull(dtbData.Rows(i)("CurrentMaterialAmount")) Then
-                    previousBalance = Format(dtbData.Rows(i)("CurrentMaterialAmount"), clsUtilData.StringFormat_Amount)
+                    afterBalanceText = Format(dtbData.Rows(i)("CurrentMaterialAmount"), clsUtilData.StringFormat_Amount)
                     currentMaterialAmount = CDec(dtbData.Rows(i)("CurrentMaterialAmount"))
                     If Not IsDBNull(dtbData.Rows(i)("SaleAmount")) Then
-                        afterBalance = Format(dtbData.Rows(i)("SaleAmount"), clsUtilData.StringFormat_Amount)
+                        saleAmountText = Format(dtbData.Rows(i)("SaleAmount"), clsUtilData.StringFormat_Amount)
                         saleAmount = CDec(dtbData.Rows(i)("SaleAmount"))
                     Else
-                        afterBalance = ""
+                        saleAmountText = ""
                         saleAmount = 0
                     End If
                     If (currentMaterialAmount = saleAmount) Then
@@ -190,26 +188,26 @@ Partial Friend Class frmDisplayTelralixStockInSale
                     Else
                         currentMaterialAmount = currentMaterialAmount - saleAmount
                     End If
-                    saleAmountText = Format(currentMaterialAmount, clsUtilData.StringFormat_Amount)
+                    previousBalanceText = Format(currentMaterialAmount, clsUtilData.StringFormat_Amount)
                 Else
-                    saleAmountText = ""
-                    previousBalance = ""
+                    previousBalanceText = ""
+                    afterBalanceText = ""
                     If Not IsDBNull(dtbData.Rows(i)("SaleAmount")) Then
-                        afterBalance = Format(dtbData.Rows(i)("SaleAmount"), clsUtilData.StringFormat_Amount)
+                        saleAmountText = Format(dtbData.Rows(i)("SaleAmount"), clsUtilData.StringFormat_Amount)
                     Else
-                        afterBalance = ""
+                        saleAmountText = ""
                     End If
                 End If
-                InsertFrontSaleStockIntoReportList(dtbData.Rows(i)("MaterialGroupID"), dtbData.Rows(i)("MaterialGroupCode"), dtbData.Rows(i)("MaterialGroupName"), dtbData.Rows(i)("MaterialGroupType"), dtbData.Rows(i)("MaterialDeptID"), CStr(dtbData.Rows(i)("MaterialDeptCode")), CStr(dtbData.Rows(i)("MaterialDeptName")), dtbData.Rows(i)("MaterialID"), CStr(dtbData.Rows(i)("MaterialCode")), CStr(dtbData.Rows(i)("MaterialName")), saleAmountText, afterBalance, previousBalance, chkDisplayAllMaterial.Checked)
+                InsertFrontSaleStockIntoReportList(dtbData.Rows(i)("MaterialGroupID"), dtbData.Rows(i)("MaterialGroupCode"), dtbData.Rows(i)("MaterialGroupName"), dtbData.Rows(i)("MaterialGroupType"), dtbData.Rows(i)("MaterialDeptID"), CStr(dtbData.Rows(i)("MaterialDeptCode")), CStr(dtbData.Rows(i)("MaterialDeptName")), dtbData.Rows(i)("MaterialID"), CStr(dtbData.Rows(i)("MaterialCode")), CStr(dtbData.Rows(i)("MaterialName")), previousBalanceText, saleAmountText, afterBalanceText, chkDisplayAllMaterial.Checked)
             End If
         Next
         ' A department of summed type 1 rows that ends the table is flushed here, after its last row.
         Dim lastRow As Integer = dtbData.Rows.Count - 1
         If (lastRow >= 0) AndAlso (dtbData.Rows(lastRow)("MaterialGroupType") = 1) Then
-            previousBalance = Format(currentMaterialAmount, clsUtilData.StringFormat_Amount)
-            afterBalance = Format(saleAmount, clsUtilData.StringFormat_Amount)
-            saleAmountText = Format(currentMaterialAmount - saleAmount, clsUtilData.StringFormat_Amount)
-            InsertFrontSaleStockIntoReportList(dtbData.Rows(lastRow)("MaterialGroupID"), dtbData.Rows(lastRow)("MaterialGroupCode"), dtbData.Rows(lastRow)("MaterialGroupName"), 1, oldMaterialDeptID, displayMaterialDeptCode, displayMaterialDeptName, 1, "", "", saleAmountText, afterBalance, previousBalance, chkDisplayAllMaterial.Checked)
+            afterBalanceText = Format(currentMaterialAmount, clsUtilData.StringFormat_Amount)
+            saleAmountText = Format(saleAmount, clsUtilData.StringFormat_Amount)
+            previousBalanceText = Format(currentMaterialAmount - saleAmount, clsUtilData.StringFormat_Amount)
+            InsertFrontSaleStockIntoReportList(dtbData.Rows(lastRow)("MaterialGroupID"), dtbData.Rows(lastRow)("MaterialGroupCode"), dtbData.Rows(lastRow)("MaterialGroupName"), 1, oldMaterialDeptID, displayMaterialDeptCode, displayMaterialDeptName, 1, "", "", previousBalanceText, saleAmountText, afterBalanceText, chkDisplayAllMaterial.Checked)
         End If
         DisplaySaleStockReportListInListview()
     End Sub
