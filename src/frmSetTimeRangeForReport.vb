@@ -147,17 +147,12 @@ Friend Class frmSetTimeRangeForReport
                         End If
                     End If
 
-                    If errorOverlap = True Then
+                    ' The existing start lying inside the new range means the new range covers it.
+                    If errorOverlap = True OrElse IsTimeInRange(checkStartDateTime, startDateTime, endDateTime) Then
                         MessageDialog(GetLanguageText(42, 53, "ไม่สามารถเพิ่มได้เนื่องจากเวลาที่เลือก ซ้อนทับกับช่วงเวลาที่มีอยู่แล้ว"), GetLanguageText(42, 51, "Invalid Data"), MessageBoxIcon.Exclamation)
                         Return False
                     End If
                 Next
-
-                ' The existing start lying inside the new range means the new range covers it.
-                If IsTimeInRange(checkStartDateTime, startDateTime, endDateTime) Then
-                    MessageDialog(GetLanguageText(42, 53, "ไม่สามารถเพิ่มได้เนื่องจากเวลาที่เลือก ซ้อนทับกับช่วงเวลาที่มีอยู่แล้ว"), GetLanguageText(42, 51, "Invalid Data"), MessageBoxIcon.Exclamation)
-                    Return False
-                End If
             End If
         Next
 
