@@ -170,6 +170,7 @@ Friend Class DisplayOrderSQL
         Else
             arrSQL = {"Select 0 as OrderDetailID, " & strProductNameAlias & " as ProductName, oc.OrderDetailID as CommentForOrderID,  0 as PositionPrefix, '' as PrefixText From OrderDetail od, Products p, " & _
                       "OrderCommentDetail oc Where oc.TransactionID = " & transID & " AND oc.ComputerID = " & transComID & _
+                      " AND od.TransactionID = oc.TransactionID AND od.ComputerID = oc.ComputerID AND od.OrderDetailID = oc.OrderDetailID " & _
                       " AND  oc.Commentcode = p.Productcode  Order by oc.OrderDetailID DESC "}
             strSQL = String.Concat(arrSQL)
         End If
