@@ -212,7 +212,8 @@ Friend Class DisplayOrderSQL
                     If isTempTable Then
                         strSQL = strSQL & "From OrderProductSetLinkDetailFront osp, Products p "
                     Else
-                        strSQL = strSQL & "From OrderSpaProductSetLinkDetail osp, Products p "
+                        strSQL = strSQL & "From (Select TransactionID, ComputerID, OrderDetailID, OrderLinkID, ProductID From OrderSpaProductSetLinkDetail " & _
+                                 "UNION Select TransactionID, ComputerID, OrderDetailID, OrderLinkID, ProductID From OrderProductLinkDetail) osp, Products p "
                     End If
 
                     strSQL = strSQL & _

@@ -97,12 +97,16 @@ Public Class OrderDetailTests
     <Fact>
     Public Sub BillPaidAtFrontIsReadFromPaidTablesAtItsPriceMode()
         ' Front copy paid (11): the detail comes from OrderDetail; price mode 1 shows RetailPrice.
-        TestHost.Reset(PaidBill(1).Concat({"INSERT INTO OrderTransactionFront (TransactionID, ComputerID, ShopID, TransactionStatusID) VALUES (7, 1, 2, 11)"}).ToArray())
+        ' Set A's Soup is linked through the product link table.
+        TestHost.Reset(PaidBill(1).Concat({"INSERT INTO OrderTransactionFront (TransactionID, ComputerID, ShopID, TransactionStatusID) VALUES (7, 1, 2, 11)",
+                                           "INSERT INTO Products (ProductID, ProductDeptID, ProductName) VALUES (3, 1, 'Set A')",
+                                           "INSERT INTO OrderDetail (TransactionID, ComputerID, OrderDetailID, ProductID, ProductSetType, Amount, RetailPrice) VALUES (7, 1, 3, 3, 7, 1, 80), (7, 1, 4, 1, -6, 1, 0)",
+                                           "INSERT INTO OrderProductLinkDetail VALUES (7, 1, 4, 3, 1, 1)"}).ToArray())
         Using form As New frmDisplayOrderDetail(TestHost.NewVariable(), False, 7, 1, "T1")
             form.Show()
             form.xcmdDisplayOrderDetail.PerformClick()
             Assert.Equal("Bob", form.txtCustomerName.Text)
-            Assert.Equal({"1.|Rice|1.00|25.00|||-", "2.|Soup|2.00|55.00|||-"}, TestHost.Rows(form.lvwDisplayOrderDetail))
+            Assert.Equal({"1.|Set A|1.00|80.00|||-", "|-Soup|1.00|0.00|||-", "2.|Rice|1.00|25.00|||-", "3.|Soup|2.00|55.00|||-"}, TestHost.Rows(form.lvwDisplayOrderDetail))
         End Using
     End Sub
 
