@@ -606,6 +606,7 @@ CREATE TABLE DepositOrderProductLinkDetail (
     ComputerID int NOT NULL,
     OrderDetailID int NOT NULL,
     OrderLinkID int NOT NULL,
+    ProductID int NOT NULL DEFAULT 0,
     PRIMARY KEY (TransactionID, ComputerID, OrderDetailID)
 );
 

@@ -366,8 +366,8 @@ Module ProductFromDepositReportModule
                 Next
             End If
 
-            'if there is the flex 
-            If drOrderDetail(index).Item("ProductSetType") = 7 Then
+            'if there is the set or the flex 
+            If productSetType = 6 OrElse productSetType = 7 Then
                 'find that order if is the flex
                 drOrderLink = dtOrderLink.Select("TransactionID = " & transID & " AND ComputerID = " & transComID & " AND OrderLinkID = " & drOrderDetail(index).Item("OrderDetailID"))
                 'insert into deposit report

@@ -88,7 +88,7 @@ INSERT INTO HistoryOfPrintBillDetail VALUES (1,1,'2024-03-05 12:00',2,1,20,NULL)
 INSERT INTO DepositTransaction VALUES (1,1,2,1,'2024-03-05','2024-03-06','2024-03-06 10:00','Khun A');
 INSERT INTO DepositOrderDetail VALUES (1,1,1,1,NULL,0,2,100,100,6),(1,1,2,0,'Cake',0,1,50,50,6),(1,1,3,3,NULL,14,1,0,0,6),(1,1,4,2,NULL,-1,1,0,0,6);
 INSERT INTO DepositOrderCommentDetailLink VALUES (1,1,3,1);
-INSERT INTO DepositOrderProductLinkDetail VALUES (1,1,4,1);
+INSERT INTO DepositOrderProductLinkDetail VALUES (1,1,4,1,2);
 INSERT INTO MaterialGroup VALUES (1,'MG1','Dry',0,0),(2,'MG2','Bakery',1,0);
 INSERT INTO MaterialDept VALUES (1,1,'MD1','Rice',0),(2,2,'BK012','Bread',0);
 INSERT INTO Materials VALUES (1,1,'M1','Jasmine rice',0),(2,2,'M2','Loaf',0);
@@ -330,7 +330,7 @@ Public Class SqlTests
                       "DepositStatus, ProductGroupID, ProductGroupName, ProductDeptID, ProductDeptName, TransactionID, ComputerID, " &
                       "OrderDetailID, ViewYear, ViewMonth, ViewDay")
         AssertColumns(comments, "TransactionID, ComputerID, OrderDetailID, CommentForOrderID, ProductName, Amount, SalePrice")
-        AssertColumns(links, "TransactionID, ComputerID, OrderDetailID, OrderLinkID, ProductName, Amount")
+        AssertColumns(links, "TransactionID, ComputerID, OrderDetailID, OrderLinkID, ProductID, ProductName, Amount")
         dt = orderSQL.GetProductFromDepositTransactionList(conn, 2, #3/1/2024#, #3/31/2024#, "1", True, True, comments, links)
         Assert.Equal(4, dt.Rows.Count)
         AssertColumns(dt, "ViewDate, TransactionName, DeliveryTelephone, DeliveryMobile, PickupDate, PickupTime, TransactionID, ComputerID, " &

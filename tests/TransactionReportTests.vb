@@ -115,16 +115,20 @@ Public Class TransactionReportTests
     ''' </summary>
     <Fact>
     Public Sub DepositReportOverDaysAndPerCustomer()
-        TestHost.Reset(Deposits)
+        ' Mr B's set (type 6) holds Noodle.
+        TestHost.Reset(Deposits.Concat({"INSERT INTO Products (ProductID, ProductDeptID, ProductCode, ProductName) VALUES (8, 1, 'P8', 'Noodle')",
+                                        "INSERT INTO DepositOrderDetail (TransactionID, ComputerID, DepositOrderID, ProductID, ProductSetType, Amount, OrderStatusID) VALUES (2, 1, 2, 8, -6, 1, 1)",
+                                        "INSERT INTO DepositOrderProductLinkDetail VALUES (2, 1, 2, 1, 8)"}).ToArray())
         Using form As New frmDisplayProductFromDepositTransactiont(TestHost.NewVariable())
             form.Show()
             form.dtpStartDate.Value = Day14
             form.dtpEndDate.Value = Day14.AddDays(1)
             form.xcmdViewReport.PerformClick()
-            Assert.Equal({"|Soup||2.00", "|||", "|15/12/2026||", "|Food : Bowls||", "|Soup||1.50"}, TestHost.Rows(form.lvwProductFromDeposit).Skip(2))
+            Assert.Equal({"|Soup||2.00", "|||", "|15/12/2026||", "|Food : Bowls||", "|Soup||1.50", "|- Noodle||1.00"}, TestHost.Rows(form.lvwProductFromDeposit).Skip(2))
 
             form.cboDisplayReportType.SelectedIndex = 1
             form.xcmdViewReport.PerformClick()
+            Assert.Equal("|- Noodle||1.00", TestHost.Rows(form.lvwProductFromDeposit).Last())
             form.xcmdPrintReport.PerformClick()
             Dim pages() As String = TestHost.PrintedText().Split(Chr(12))
             Assert.Contains("Mr A : 111", pages(0))
